@@ -1,0 +1,84 @@
+namespace be.business.connector.gfddpp.tipsystem.threading {
+
+	/// <summary>
+	/// Replaces the encrypted content of one medication-history entry with its unsealed product, in
+	/// place on the shared object, then releases one permit.
+	/// </summary>
+	public class ProductDecryptorThread : java.lang.Thread {
+		private static readonly org.apache.log4j.Logger LOG;
+		private be.apb.standards.smoa.schema.model.v1.MedicationHistoryType medicationHistoryType;
+		private byte[] encoded;
+		private be.apb.gfddpp.common.utils.JaxContextCentralizer jaxContextCentralizer;
+		private java.util.concurrent.Semaphore available;
+		private net.sf.ehcache.Cache kgssCache;
+		public static void EnsureProductLoaded() {
+		}
+
+		public ProductDecryptorThread(java.util.concurrent.Semaphore available, be.apb.standards.smoa.schema.model.v1.MedicationHistoryType medicationHistoryType, byte[] encoded, be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl pcdhModule, net.sf.ehcache.Cache kgssCache) {
+			jaxContextCentralizer = be.apb.gfddpp.common.utils.JaxContextCentralizer.getInstance();
+			this.available = available;
+			this.medicationHistoryType = medicationHistoryType;
+			this.encoded = encoded;
+			this.kgssCache = kgssCache;
+		}
+
+		private be.ehealth.technicalconnector.service.kgss.domain.KeyResult getKey(be.apb.standards.smoa.schema.model.v1.EncryptedContentType encryptedContent) {
+			// Stays null when the key id is not cached; the unseal then receives a null key.
+			be.ehealth.technicalconnector.service.kgss.domain.KeyResult key = null;
+			LOG.info(new java.lang.StringBuilder("GET KEY FROM CACHE FOR ID: ").append(encryptedContent.getEncryptionKeyId()).toString());
+			net.sf.ehcache.Element element = kgssCache.@get((object)encryptedContent.getEncryptionKeyId());
+			if (element != null) {
+				key = (be.ehealth.technicalconnector.service.kgss.domain.KeyResult)element.getObjectValue();
+			}
+			return key;
+		}
+
+		private be.apb.gfddpp.common.utils.JaxContextCentralizer getJaxContextCentralizer() {
+			return jaxContextCentralizer;
+		}
+
+		static ProductDecryptorThread() {
+			LOG = org.apache.log4j.Logger.getLogger(ikvm.@internal.ClassLiteral<ProductDecryptorThread>.Value);
+		}
+
+		public override void run() {
+			// Entries without encrypted content are left unchanged, but the permit is still
+			// released.
+			if (medicationHistoryType.getEncryptedContent() != null) {
+				be.apb.standards.smoa.schema.model.v1.EncryptedContentType encryptedContent = medicationHistoryType.getEncryptedContent();
+				be.apb.standards.smoa.schema.model.v1.HistoryProductType product = null;
+				if (encryptedContent != null) {
+					try {
+						byte[] sealedProduct = encryptedContent.getProduct();
+						LOG.info("GET KEY START");
+						be.ehealth.technicalconnector.service.kgss.domain.KeyResult key = getKey(encryptedContent);
+						LOG.info("GET KEY END");
+						byte[] unsealedProduct = be.business.connector.core.technical.connector.utils.Crypto.unsealForUnknown(key, sealedProduct);
+						// Logs the full unsealed product at debug level.
+						LOG.debug(new java.lang.StringBuilder("******************* convertEncryptedContentToProduct product unsealed: ").append(java.lang.String.newhelper(unsealedProduct)).append(" ***********************").toString());
+						// Unmarshals the unsealed bytes as a HistoryProductType.
+						product = (be.apb.standards.smoa.schema.model.v1.HistoryProductType)getJaxContextCentralizer().toObject(ikvm.@internal.ClassLiteral<be.apb.standards.smoa.schema.model.v1.HistoryProductType>.Value, unsealedProduct);
+					} catch (be.apb.gfddpp.common.exceptions.GFDDPPException e) {
+						be.apb.standards.smoa.schema.id.v1.EntityIdType entityId = (be.apb.standards.smoa.schema.id.v1.EntityIdType)medicationHistoryType.getEntityId();
+						LOG.error(new java.lang.StringBuilder("can not convert product : ").append(entityId.getId()).toString());
+						LOG.error(java.lang.Throwable.instancehelper_getMessage(e), e);
+					} catch (be.business.connector.core.exceptions.IntegrationModuleException e) {
+						be.apb.standards.smoa.schema.id.v1.EntityIdType entityId = (be.apb.standards.smoa.schema.id.v1.EntityIdType)medicationHistoryType.getEntityId();
+						LOG.error(new java.lang.StringBuilder("can not convert product : ").append(entityId.getId()).toString());
+						LOG.error(e.getMessage(), e);
+					} catch (System.Exception e) {
+						// The log text names KGSSTHREAD although this is the product decryptor.
+						LOG.error("Exception occured in KGSSTHREAD:", e);
+					}
+				}
+				// Set even after a failure, so the entry ends with a null product and no encrypted
+				// content; the sealed data is not kept.
+				medicationHistoryType.setProduct(product);
+				medicationHistoryType.setEncryptedContent(null);
+			}
+			// Released whether or not decryption worked, so the waiting caller can count
+			// completions.
+			available.release();
+		}
+	}
+}

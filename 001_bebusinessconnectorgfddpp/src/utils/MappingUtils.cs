@@ -1,0 +1,301 @@
+using be.apb.gfddpp.common.medicationscheme.status;
+using be.apb.standards.smoa.schema.v1;
+using be.business.connector.core.exceptions;
+using be.business.connector.core.utils;
+using be.business.connector.gfddpp.domain.medicationscheme.protocol;
+using be.business.connector.gfddpp.tipsystem.threading;
+using ikvm.@internal;
+using java.lang;
+using java.util;
+using java.util.concurrent;
+using net.sf.ehcache;
+using org.apache.commons.lang3;
+using org.apache.log4j;
+using SubjectTimestamp = be.business.connector.gfddpp.domain.medicationscheme.SubjectTimestamp;
+using Status = be.business.connector.gfddpp.domain.medicationscheme.Status;
+using UpdatedBy = be.business.connector.gfddpp.domain.medicationscheme.UpdatedBy;
+using Source = be.business.connector.gfddpp.domain.medicationscheme.Source;
+using DataEntry = be.business.connector.gfddpp.domain.medicationscheme.DataEntry;
+
+namespace be.business.connector.gfddpp.utils
+{
+    public class MappingUtils : java.lang.Object
+    {
+
+        /// <summary>
+        /// Copies the message ids, current time and each subject's last update and version. It then
+        /// maps the top-level status and every error. An unknown status code anywhere throws
+        /// IntegrationModuleException.
+        /// </summary>
+        public static RetrieveTimestampsResponse mapMedicationSchemeTimestampsResponse(MedicationSchemeTimestampsResponse pcdhResponse)
+        {
+            RetrieveTimestampsResponse retrieveTimestampsResponse = new RetrieveTimestampsResponse();
+            retrieveTimestampsResponse.setCurrentDateTime(pcdhResponse.getCurrentDateTime().toGregorianCalendar());
+            retrieveTimestampsResponse.setClientMessageID(pcdhResponse.getClientMessageId());
+            retrieveTimestampsResponse.setServerMessageID(pcdhResponse.getServerMessageId());
+            Iterator iterator = pcdhResponse.getSubjectTimestamp().iterator();
+            while (iterator.hasNext())
+            {
+                MedicationSchemeTimestampsResponse.SubjectTimestamp subjectTimestamp = (MedicationSchemeTimestampsResponse.SubjectTimestamp)iterator.next();
+                retrieveTimestampsResponse.getSubjects().add(new SubjectTimestamp(subjectTimestamp.getSubjectId(), (Calendar)subjectTimestamp.getLastUpdated().toGregorianCalendar(), subjectTimestamp.getVersion()));
+            }
+            // Unlike the entries mapping, the message here comes from the resolver for the mapped
+            // code, not from the service's own text.
+            MSStatusCode statusCode = mapStatusCode(((AbstractStatus)((AbstractMedicationSchemeResponse)pcdhResponse).getStatus()).getCode());
+            retrieveTimestampsResponse.setStatus(new Status(statusCode.getCode(), MSStatusResolver.getStatusMessage(statusCode)));
+            Iterator iterator1 = ((AbstractMedicationSchemeResponse)pcdhResponse).getStatus().getError().iterator();
+            while (iterator1.hasNext())
+            {
+                Error error = (Error)iterator1.next();
+                MSStatusCode mSStatusCode = mapStatusCode(((AbstractStatus)error).getCode());
+                retrieveTimestampsResponse.getStatus().getErrors().add(new be.business.connector.gfddpp.domain.medicationscheme.Error(mSStatusCode.getCode(), MSStatusResolver.getStatusMessage(mSStatusCode), ((java.lang.Enum)error.getReferenceType()).name(), error.getReference()));
+            }
+            return retrieveTimestampsResponse;
+        }
+
+        /// <summary>
+        /// The service's own status message is kept as it is. Only the code is mapped, and the
+        /// errors get resolver messages.
+        /// </summary>
+        public static FetchDataEntriesResponse mapMedicationSchemeEntriesResponse(MedicationSchemeEntriesResponse pcdhResponse,
+            Cache kgssCache, int threadLimit)
+        {
+            FetchDataEntriesResponse fetchDataEntriesResponse = new FetchDataEntriesResponse();
+            fetchDataEntriesResponse.setClientMessageID(((AbstractMedicationSchemeResponse)pcdhResponse).getClientMessageId());
+            fetchDataEntriesResponse.setServerMessageID(((AbstractMedicationSchemeResponse)pcdhResponse).getServerMessageId());
+            fetchDataEntriesResponse.setSubjectID(pcdhResponse.getSubjectId());
+            fetchDataEntriesResponse.setStatus(new Status());
+            fetchDataEntriesResponse.getStatus().setMessage(((AbstractStatus)((AbstractMedicationSchemeResponse)pcdhResponse).getStatus()).getMessage());
+            MSStatusCode mSStatusCode = mapStatusCode(((AbstractStatus)((AbstractMedicationSchemeResponse)pcdhResponse).getStatus()).getCode());
+            fetchDataEntriesResponse.getStatus().setCode(mSStatusCode.getCode());
+            Iterator iterator = ((AbstractMedicationSchemeResponse)pcdhResponse).getStatus().getError().iterator();
+            while (iterator.hasNext())
+            {
+                Error error = (Error)iterator.next();
+                MSStatusCode mSStatusCode1 = mapStatusCode(((AbstractStatus)error).getCode());
+                fetchDataEntriesResponse.getStatus().getErrors().add(new be.business.connector.gfddpp.domain.medicationscheme.Error(mSStatusCode1.getCode(), MSStatusResolver.getStatusMessage(mSStatusCode1), ((java.lang.Enum)error.getReferenceType()).name(), error.getReference()));
+            }
+            // Any status other than success returns only the ids, subject, status and errors.
+            // Nodes, version and lastUpdated stay unset, and nothing is decrypted.
+            if (!MSStatusCode.MEDICATION_SCHEME_SUCCESS.equals(mSStatusCode))
+            {
+                return fetchDataEntriesResponse;
+            }
+            MedicationSchemeResponse medicationScheme = pcdhResponse.getMedicationScheme();
+            // A success status without a medication scheme node is treated as an integration error
+            // rather than as an empty result.
+            if (medicationScheme == null)
+            {
+                string label = I18nHelper.getLabel("error.no.medication.node");
+                throw new IntegrationModuleException(label);
+            }
+            fetchDataEntriesResponse.setLastUpdated(medicationScheme.getLastUpdated().toGregorianCalendar());
+            fetchDataEntriesResponse.setVersion(medicationScheme.getVersion());
+            be.business.connector.gfddpp.domain.medicationscheme.Node node = new be.business.connector.gfddpp.domain.medicationscheme.Node();
+            fetchDataEntriesResponse.getNodes().add(node);
+            node.setName("medication-scheme");
+            node.setVersion(java.lang.Integer.valueOf(medicationScheme.getVersion()));
+            node.setUpdatedBy(new UpdatedBy());
+            if (medicationScheme.getUpdatedBy().getOrganization() != null)
+            {
+                var organization = medicationScheme.getUpdatedBy().getOrganization();
+                be.business.connector.gfddpp.domain.medicationscheme.Organization organization1 = new be.business.connector.gfddpp.domain.medicationscheme.Organization();
+                organization1.setName(organization.getName());
+                organization1.setActorIdValue(organization.getOrganizationId());
+                organization1.setActorIdSource(Source.fromValue(((java.lang.Enum)organization.getOrganizationIdType()).name()));
+                organization1.setRole(((java.lang.Enum)organization.getRole()).name());
+                node.getUpdatedBy().setOrganization(organization1);
+            }
+            if (medicationScheme.getUpdatedBy().getPerson() != null)
+            {
+                var person = medicationScheme.getUpdatedBy().getPerson();
+                be.business.connector.gfddpp.domain.medicationscheme.Person person1 = new be.business.connector.gfddpp.domain.medicationscheme.Person();
+                person1.setFirstName(person.getFirstName());
+                person1.setLastName(person.getLastName());
+                Iterator iterator1 = person.getPersonId().iterator();
+                while (iterator1.hasNext())
+                {
+                    var personIdentifier = (PersonIdentifier)iterator1.next();
+                    // The id types are checked independently. A repeated NIHII or INSS keeps the
+                    // last value, and other id types are ignored.
+                    if (PersonIdType.NIHII.equals(personIdentifier.getIdType()))
+                    {
+                        person1.setNihii(personIdentifier.getIdValue());
+                    }
+                    if (PersonIdType.INSS.equals(personIdentifier.getIdType()))
+                    {
+                        person1.setSsin(personIdentifier.getIdValue());
+                    }
+                }
+                person1.setRole(((java.lang.Enum)person.getRole()).name());
+                node.getUpdatedBy().setPerson(person1);
+            }
+            var paginationInfo = medicationScheme.getPaginationInfo();
+            node.setPagination(new be.business.connector.gfddpp.domain.medicationscheme.PaginationInfo());
+            // The pagination URI is the read-all URI for the subject, not one supplied by the
+            // service. Size, index and count are copied unchanged.
+            node.getPagination().setUri(DataEntryURI.readAllURI(pcdhResponse.getSubjectId()).toString());
+            node.getPagination().setPaginationSize(paginationInfo.getPaginationSize());
+            node.getPagination().setPaginationIndex(paginationInfo.getPaginationIndex());
+            node.getPagination().setRecordCount(paginationInfo.getRecordCount());
+            var arrayList = new ArrayList();
+            node.setDataEntries(arrayList);
+            // Decryption runs for all entries before the loop, because each loop step looks up its
+            // finished thread in this map by the same DataEntryResponse instance.
+            var map = doDecryptions(medicationScheme.getDataEntry(), kgssCache, threadLimit);
+            Iterator iterator2 = medicationScheme.getDataEntry().iterator();
+            while (iterator2.hasNext())
+            {
+                DataEntryResponse dataEntryResponse = (DataEntryResponse)iterator2.next();
+                DataEntry dataEntry = new DataEntry();
+                // Every entry carries the scheme-level version of the node it belongs to.
+                dataEntry.setNodeVersion(node.getVersion());
+                dataEntry.setDataEntryURI(DataEntryURI.readURI(pcdhResponse.getSubjectId(), ((AbstractDataEntry)dataEntryResponse).getDataEntryId(), ((AbstractDataEntry)dataEntryResponse).getDataEntryVersion().intValue()).toString());
+                dataEntry.setBusinessData(((GeneralDecryptorThread)map.get(dataEntryResponse)).getDecoded());
+                dataEntry.getMetadata().put("sguid", medicationScheme.getSguid());
+                dataEntry.getMetadata().put("dguid", ((AbstractDataEntry)dataEntryResponse).getDguid());
+                dataEntry.getMetadata().put("tguid", ((AbstractDataEntry)dataEntryResponse).getDataEntryId());
+                dataEntry.getMetadata().put("availabilityStatus", (object)((java.lang.Enum)((AbstractDataEntry)dataEntryResponse).getAvailabilityStatus()).name());
+                dataEntry.getMetadata().put("formatCode", (object)((java.lang.Enum)((AbstractDataEntry)dataEntryResponse).getFormatCode()).name());
+                if (dataEntryResponse.getAuthor() != null)
+                {
+                    if (dataEntryResponse.getAuthor().getOrganization() != null)
+                    {
+                        Organization organization2 = dataEntryResponse.getAuthor().getOrganization();
+                        // Blank names are left out of the metadata. The organization id, id source
+                        // and role are always written.
+                        addIfNotBlank(dataEntry.getMetadata(), "authorName", organization2.getName());
+                        dataEntry.getMetadata().put("authorOrganizationId", organization2.getOrganizationId());
+                        dataEntry.getMetadata().put("authorOrganizationIdSource", (object)((java.lang.Enum)organization2.getOrganizationIdType()).name());
+                        dataEntry.getMetadata().put("authorRole", (object)((java.lang.Enum)organization2.getRole()).name());
+                    }
+                    if (dataEntryResponse.getAuthor().getPerson() != null)
+                    {
+                        Person person2 = dataEntryResponse.getAuthor().getPerson();
+                        addIfNotBlank(dataEntry.getMetadata(), "authorFirstName", person2.getFirstName());
+                        addIfNotBlank(dataEntry.getMetadata(), "authorLastName", person2.getLastName());
+                        Iterator iterator3 = person2.getPersonId().iterator();
+                        while (iterator3.hasNext())
+                        {
+                            PersonIdentifier personIdentifier = (PersonIdentifier)iterator3.next();
+                            // The key is "author" followed by the id type's string form, for
+                            // example "author" plus NIHII. A person with two ids of the same type
+                            // keeps only the last one.
+                            dataEntry.getMetadata().put(new StringBuilder().append("author").append((object)personIdentifier.getIdType()).toString(), personIdentifier.getIdValue());
+                        }
+                        // When both an organization and a person are present, the person's role
+                        // overwrites authorRole set by the organization branch.
+                        dataEntry.getMetadata().put("authorRole", (object)((java.lang.Enum)person2.getRole()).name());
+                    }
+                }
+                // Free-form metadata is written last, so a key that collides with sguid, dguid,
+                // tguid or an author key replaces the mapped value.
+                if (((AbstractDataEntry)dataEntryResponse).getMetaDataList() != null)
+                {
+                    var metadata = ((AbstractDataEntry)dataEntryResponse).getMetaDataList().getMetaData();
+                    for (var i1 = 0; i1 < metadata.size(); i1++)
+                    {
+                        dataEntry.getMetadata().put(((MetaDataType)metadata.get(i1)).getKey(), ((MetaDataType)metadata.get(i1)).getValue());
+                    }
+                }
+                ((List)arrayList).add(dataEntry);
+            }
+            return fetchDataEntriesResponse;
+        }
+
+        /// <summary>
+        /// Converts the service's code string to the enum by exact constant name. An unknown code
+        /// is reported as a validation error rather than passing through the
+        /// IllegalArgumentException. A null code also fails inside valueOf, but with a different
+        /// exception that is not caught here.
+        /// </summary>
+        public static MSStatusCode mapStatusCode(string statusCode)
+        {
+            try
+            {
+                return MSStatusCode.valueOf(statusCode);
+            }
+            catch (IllegalArgumentException)
+            {
+            }
+            string label = I18nHelper.getLabel("error.validation.status.code");
+            throw new IntegrationModuleException(label);
+        }
+
+        /// <summary>
+        /// Builds one decryptor thread per data entry, keyed by the entry object itself, and
+        /// returns the map only after every thread has released its permit. With an empty list no
+        /// thread starts and the final acquire succeeds at once.
+        /// </summary>
+        private static Map doDecryptions(List dataEntries, Cache kgssCache, int threadLimit)
+        {
+            var semaphore = new Semaphore(threadLimit, true);
+            var hashMap = new HashMap();
+            Iterator iterator = ((Collection)dataEntries).iterator();
+            while (iterator.hasNext())
+            {
+                var dataEntryResponse = (DataEntryResponse)iterator.next();
+                // An entry without encrypted data aborts the whole mapping before any thread
+                // starts, so no decryption work is wasted. The error label carries the entry's
+                // dguid.
+                if (((AbstractDataEntry)dataEntryResponse).getEncryptedData() == null)
+                {
+                        var label = I18nHelper.getLabel("error.no.business.data", new object[]{
+                            ((AbstractDataEntry)dataEntryResponse).getDguid()
+                        });
+                    throw new IntegrationModuleException(label);
+                }
+                string encryptionKeyId = ((AbstractDataEntry)dataEntryResponse).getEncryptedData().getEncryptionKeyId();
+                var data = ((AbstractDataEntry)dataEntryResponse).getEncryptedData().getData();
+                var generalDecryptorThread = new GeneralDecryptorThread(semaphore, data, encryptionKeyId, kgssCache);
+                ((Map)hashMap).put(dataEntryResponse, generalDecryptorThread);
+            }
+            // Each thread takes one semaphore permit before it starts, so at most threadLimit
+            // decryptions run at once. The release is assumed to happen inside
+            // GeneralDecryptorThread once it finishes, since the loop blocks until a permit frees
+            // up. With 10 entries and a limit of 3, the fourth start waits until one of the first
+            // three threads gives its permit back.
+            iterator = ((Map)hashMap).values().iterator();
+            while (iterator.hasNext())
+            {
+                var generalDecryptorThread1 = (GeneralDecryptorThread)iterator.next();
+                semaphore.acquireUninterruptibly();
+                generalDecryptorThread1.start();
+            }
+            try
+            {
+                // Taking all threadLimit permits blocks until every started thread has released
+                // its permit, so this acts as the join before the results are read. Without it,
+                // getDecoded could be called on a thread that is still running. A fair semaphore
+                // serves waiters in arrival order, so this bulk acquire is not starved by later
+                // requests.
+                semaphore.acquireUninterruptibly(threadLimit);
+            }
+            catch (IllegalArgumentException illegalArgumentException)
+            {
+                LOG.debug((object)new StringBuilder().append("Incorrect Thread configuration : ").append((object)illegalArgumentException).toString());
+            }
+            return hashMap;
+        }
+
+        private static void addIfNotBlank(Map metadata, string key, string value)
+        {
+            if (StringUtils.isNotBlank(value))
+            {
+                metadata.put(key, value);
+            }
+        }
+
+        static MappingUtils()
+        {
+            LOG = Logger.getLogger(ClassLiteral<MappingUtils>.Value);
+        }
+
+        public MappingUtils()
+        {
+        }
+
+
+        private static readonly Logger LOG;
+    }
+}
