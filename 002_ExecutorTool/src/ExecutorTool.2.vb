@@ -14,7 +14,7 @@ Imports java.text
 Imports be.business.connector.core.utils
 Imports be.business.connector.recipe.executor.domain
 Imports be.business.connector.gfddpp.domain
-Imports be.apb.gfddpp.common.utils
+Imports be.cyrevia.gfddpp.common.utils
 
 Partial Public Class ExecutorTool
     Inherits System.Windows.Forms.Form
@@ -329,7 +329,7 @@ Exception:
 
     End Sub
 
-    Private Sub btnMandatePersonal_Click(sender As Object, e As EventArgs)
+    Private Sub btnMandatePersonal_Click(sender As Object, e As EventArgs) Handles btnMandatePersonal.Click
         On Error GoTo Exception
         btnMandatePersonal.Enabled = False
         rtbMandateResponse.Text = createNewSession(SessionType.MANDATE_SESSION, Nothing, Nothing)
@@ -586,7 +586,7 @@ Exception:
         End If
     End Sub
 
-    Private Sub btnConsult_click(sender As Object, e As EventArgs)
+    Private Sub btnConsult_click(sender As Object, e As EventArgs) Handles btnConsult.Click
         On Error GoTo Exception
         performTestConsultation()
         Exit Sub

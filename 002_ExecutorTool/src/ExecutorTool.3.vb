@@ -1,4 +1,4 @@
-Imports be.apb.gfddpp.common.utils
+Imports be.cyrevia.gfddpp.common.utils
 Imports be.business.connector.core.utils
 Imports be.fgov.ehealth.standards.kmehr.id.v1
 Imports be.fgov.ehealth.standards.kmehr.schema.v1
@@ -74,7 +74,7 @@ Fout:
         Return folder
     End Function
 
-    Private Sub btnArchivePrescriptionMessages_Click(sender As Object, e As EventArgs)
+    Private Sub btnArchivePrescriptionMessages_Click(sender As Object, e As EventArgs) Handles btnArchivePrescriptionMessages.Click
         On Error GoTo Fout
         ' Disabled while the call runs to block a second click. Both the success path and Fout
         ' enable it again, so an error never leaves it disabled.
@@ -87,7 +87,7 @@ Fout:
         btnArchivePrescriptionMessages.Enabled = True
     End Sub
 
-    Private Sub btnArchivePrescriptionCommentMessages_Click(sender As Object, e As EventArgs)
+    Private Sub btnArchivePrescriptionCommentMessages_Click(sender As Object, e As EventArgs) Handles btnArchivePrescriptionCommentMessages.Click
         On Error GoTo Fout
         Me.btnArchivePrescriptionCommentMessages.Enabled = False
         ' The rid and the comment text are passed exactly as typed, with no trimming or empty
@@ -100,7 +100,7 @@ Fout:
         btnArchivePrescriptionCommentMessages.Enabled = True
     End Sub
 
-    Private Sub btnRegisterMedicationSchemeEntries_Click(sender As Object, e As EventArgs)
+    Private Sub btnRegisterMedicationSchemeEntries_Click(sender As Object, e As EventArgs) Handles btnRegisterMedicationSchemeEntries.Click
         On Error GoTo Fout
         Me.btnRegisterMedicationSchemeEntries.Enabled = False
         Dim request As be.business.connector.gfddpp.domain.medicationscheme.protocol.StoreDataEntriesRequest = New be.business.connector.gfddpp.domain.medicationscheme.protocol.StoreDataEntriesRequest()
@@ -116,7 +116,7 @@ Fout:
         btnRegisterMedicationSchemeEntries.Enabled = True
     End Sub
 
-    Private Sub btnGetMedicationSchemeTimestamps_Click(sender As Object, e As EventArgs)
+    Private Sub btnGetMedicationSchemeTimestamps_Click(sender As Object, e As EventArgs) Handles btnGetMedicationSchemeTimestamps.Click
         On Error GoTo Fout
         Me.btnGetMedicationSchemeTimestamps.Enabled = False
         Dim request As be.business.connector.gfddpp.domain.medicationscheme.protocol.RetrieveTimestampsRequest = New be.business.connector.gfddpp.domain.medicationscheme.protocol.RetrieveTimestampsRequest()
@@ -130,7 +130,7 @@ Fout:
         btnGetMedicationSchemeTimestamps.Enabled = True
     End Sub
 
-    Private Sub btnGetMedicationSchemeEntries_Click(sender As Object, e As EventArgs)
+    Private Sub btnGetMedicationSchemeEntries_Click(sender As Object, e As EventArgs) Handles btnGetMedicationSchemeEntries.Click
         On Error GoTo Fout
         Me.btnGetMedicationSchemeEntries.Enabled = False
         Dim request As be.business.connector.gfddpp.domain.medicationscheme.protocol.FetchDataEntriesRequest = New be.business.connector.gfddpp.domain.medicationscheme.protocol.FetchDataEntriesRequest()
