@@ -108,7 +108,7 @@ Partial Public Class ExecutorTool
             If InStr(Command(), "-mock=true") <> 0 Then
                 modulePCDHInstance = New be.business.connector.gfddpp.pcdh.mock.PCDHIntegrationModuleMock()
             Else
-                modulePCDHInstance = New be.business.connector.gfddpp.pcdh.PCDHIntegrationModuleImpl()
+                modulePCDHInstance = New be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl()
             End If
             initPCDH = True
         End If

@@ -7,7 +7,7 @@ namespace be.business.connector.gfddpp.domain
 	[global::javax.xml.bind.annotation.XmlRootElement]
 	public class SealedMessageRequestTypeXml : global::java.lang.Object
 	{
-		internal global::be.ehealth.apb.gfddpp.services.tipsystem.SealedMessageRequestType sealedMessageRequestType;
+		internal global::be.ehealth.cyrevia.gfddpp.services.tipsystem.SealedMessageRequestType sealedMessageRequestType;
 
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
 		[global::IKVM.Attributes.LineNumberTable(8)]
@@ -15,9 +15,9 @@ namespace be.business.connector.gfddpp.domain
 		{
 		}
 
-		public virtual global::be.ehealth.apb.gfddpp.services.tipsystem.SealedMessageRequestType getSealedMessageRequestType() => sealedMessageRequestType;
+		public virtual global::be.ehealth.cyrevia.gfddpp.services.tipsystem.SealedMessageRequestType getSealedMessageRequestType() => sealedMessageRequestType;
 		
-		public virtual void setSealedMessageRequestType(global::be.ehealth.apb.gfddpp.services.tipsystem.SealedMessageRequestType sealedMessageRequestType)
+		public virtual void setSealedMessageRequestType(global::be.ehealth.cyrevia.gfddpp.services.tipsystem.SealedMessageRequestType sealedMessageRequestType)
 		{
 			this.sealedMessageRequestType = sealedMessageRequestType;
 		}

@@ -15,6 +15,8 @@ using javax.xml.transform;
 using javax.xml.transform.dom;
 using java.io;
 using java.util;
+using Error = be.business.connector.gfddpp.domain.medicationscheme.Error;
+using Source = javax.xml.transform.Source;
 
 namespace be.business.connector.gfddpp.utils
 {

@@ -1,5 +1,5 @@
-using be.apb.gfddpp.common.medicationscheme.status;
-using be.apb.standards.smoa.schema.v1;
+using be.cyrevia.gfddpp.common.medicationscheme.status;
+using be.cyrevia.standards.smoa.schema.v1;
 using be.business.connector.core.exceptions;
 using be.business.connector.core.utils;
 using be.business.connector.gfddpp.domain.medicationscheme.protocol;
@@ -16,6 +16,7 @@ using Status = be.business.connector.gfddpp.domain.medicationscheme.Status;
 using UpdatedBy = be.business.connector.gfddpp.domain.medicationscheme.UpdatedBy;
 using Source = be.business.connector.gfddpp.domain.medicationscheme.Source;
 using DataEntry = be.business.connector.gfddpp.domain.medicationscheme.DataEntry;
+using Error = be.cyrevia.standards.smoa.schema.v1.Error;
 
 namespace be.business.connector.gfddpp.utils
 {

@@ -61,19 +61,19 @@ namespace be.business.connector.gfddpp.pcdh.mock
 			// the response is canned.
 			global::be.business.connector.projects.common.utils.ValidationUtils.validateIncomingFieldsGetData(patientIdType, patientId, dataType, dateRange);
 			byte[] response = getResponse("MOCK_GETDATA");
-			global::be.business.connector.core.utils.MarshallerHelper helper = new global::be.business.connector.core.utils.MarshallerHelper(global::ikvm.@internal.ClassLiteral<global::be.apb.standards.smoa.schema.v1.SingleMessage>.Value, global::ikvm.@internal.ClassLiteral<global::be.apb.standards.smoa.schema.v1.SingleMessage>.Value);
-			global::be.apb.gfddpp.common.utils.SingleMessageWrapper wrapper;
+			global::be.business.connector.core.utils.MarshallerHelper helper = new global::be.business.connector.core.utils.MarshallerHelper(global::ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.v1.SingleMessage>.Value, global::ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.v1.SingleMessage>.Value);
+			global::be.cyrevia.gfddpp.common.utils.SingleMessageWrapper wrapper;
 			// Local data is merged only when it has at least one byte; null or empty returns the
 			// canned message alone.
 			if (localData != null && localData.Length > 0)
 			{
 				((global::org.apache.log4j.Category)LOG).debug((object)"******************** Consolidation **********************");
-				global::be.apb.standards.smoa.schema.v1.SingleMessage consolidated;
+				global::be.cyrevia.standards.smoa.schema.v1.SingleMessage consolidated;
 				try
 				{
 					consolidated = global::be.business.connector.gfddpp.utils.ConsolidateUtils.createConsolidatedGetDataResponse(response, localData, patientId);
 				}
-				catch (global::be.apb.gfddpp.validation.exception.SingleMessageValidationException ex)
+				catch (global::be.cyrevia.gfddpp.validation.exception.SingleMessageValidationException ex)
 				{
 					((global::org.apache.log4j.Category)LOG).error((object)"", (global::System.Exception)ex);
 					// The validation cause is logged, and the caller sees only the localised
@@ -81,23 +81,23 @@ namespace be.business.connector.gfddpp.pcdh.mock
 					string label = global::be.business.connector.core.utils.I18nHelper.getLabel("error.xml.invalid.singlemessage");
 					throw new global::be.business.connector.core.exceptions.IntegrationModuleException(label);
 				}
-				wrapper = new global::be.apb.gfddpp.common.utils.SingleMessageWrapper(consolidated);
+				wrapper = new global::be.cyrevia.gfddpp.common.utils.SingleMessageWrapper(consolidated);
 			}
 			else
 			{
-				wrapper = new global::be.apb.gfddpp.common.utils.SingleMessageWrapper((global::be.apb.standards.smoa.schema.v1.SingleMessage)helper.toObject(response));
+				wrapper = new global::be.cyrevia.gfddpp.common.utils.SingleMessageWrapper((global::be.cyrevia.standards.smoa.schema.v1.SingleMessage)helper.toObject(response));
 			}
 			// Every history entry is stamped with the caller's patient id as an INSS id, so the
 			// canned file looks as if it were about the requested patient.
-			global::be.apb.standards.smoa.schema.model.v1.ObjectFactory factory = new global::be.apb.standards.smoa.schema.model.v1.ObjectFactory();
-			global::be.apb.standards.smoa.schema.model.v1.MinSetPatient patient = factory.createMinSetPatient();
-			global::be.apb.standards.smoa.schema.id.v1.InssIdType inssId = new global::be.apb.standards.smoa.schema.id.v1.InssIdType();
+			global::be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory factory = new global::be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory();
+			global::be.cyrevia.standards.smoa.schema.model.v1.MinSetPatient patient = factory.createMinSetPatient();
+			global::be.cyrevia.standards.smoa.schema.id.v1.InssIdType inssId = new global::be.cyrevia.standards.smoa.schema.id.v1.InssIdType();
 			inssId.setId(patientId);
-			patient.setPersonId((global::be.apb.standards.smoa.schema.id.v1.AbstractPersonIdType)inssId);
+			patient.setPersonId((global::be.cyrevia.standards.smoa.schema.id.v1.AbstractPersonIdType)inssId);
 			global::java.util.Iterator iterator = wrapper.getAllMedicationHistoryEntries().iterator();
 			while (iterator.hasNext())
 			{
-				global::be.apb.standards.smoa.schema.model.v1.MedicationHistoryType entry = (global::be.apb.standards.smoa.schema.model.v1.MedicationHistoryType)iterator.next();
+				global::be.cyrevia.standards.smoa.schema.model.v1.MedicationHistoryType entry = (global::be.cyrevia.standards.smoa.schema.model.v1.MedicationHistoryType)iterator.next();
 				entry.setMinPatient(patient);
 			}
 			// Output bytes are turned into a string by newhelper with its own charset handling.
@@ -114,11 +114,11 @@ namespace be.business.connector.gfddpp.pcdh.mock
 			byte[] response = getResponse("MOCK_GET_MEDICATIONSCHEME_TIMESTAMPS");
 			try
 			{
-				global::be.business.connector.core.utils.MarshallerHelper helper = new global::be.business.connector.core.utils.MarshallerHelper(global::ikvm.@internal.ClassLiteral<global::be.apb.standards.smoa.schema.v1.SingleMessage>.Value, global::ikvm.@internal.ClassLiteral<global::be.apb.standards.smoa.schema.v1.SingleMessage>.Value);
-				global::be.apb.gfddpp.common.utils.SingleMessageWrapper wrapper = new global::be.apb.gfddpp.common.utils.SingleMessageWrapper((global::be.apb.standards.smoa.schema.v1.SingleMessage)helper.toObject(response));
+				global::be.business.connector.core.utils.MarshallerHelper helper = new global::be.business.connector.core.utils.MarshallerHelper(global::ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.v1.SingleMessage>.Value, global::ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.v1.SingleMessage>.Value);
+				global::be.cyrevia.gfddpp.common.utils.SingleMessageWrapper wrapper = new global::be.cyrevia.gfddpp.common.utils.SingleMessageWrapper((global::be.cyrevia.standards.smoa.schema.v1.SingleMessage)helper.toObject(response));
 				// Assumes the first event is a timestamps response; an empty list or another type
 				// ends in errorHandler.
-				global::be.apb.standards.smoa.schema.v1.MedicationSchemeTimestampsResponse timestampsResponse = (global::be.apb.standards.smoa.schema.v1.MedicationSchemeTimestampsResponse)wrapper.getEvents().@get(0);
+				global::be.cyrevia.standards.smoa.schema.v1.MedicationSchemeTimestampsResponse timestampsResponse = (global::be.cyrevia.standards.smoa.schema.v1.MedicationSchemeTimestampsResponse)wrapper.getEvents().@get(0);
 				return global::be.business.connector.gfddpp.utils.MappingUtils.mapMedicationSchemeTimestampsResponse(timestampsResponse);
 			}
 			catch (global::System.Exception ex)
@@ -138,9 +138,9 @@ namespace be.business.connector.gfddpp.pcdh.mock
 			byte[] response = getResponse("MOCK_GET_MEDICATIONSCHEME_ENTRIES");
 			try
 			{
-				global::be.business.connector.core.utils.MarshallerHelper helper = new global::be.business.connector.core.utils.MarshallerHelper(global::ikvm.@internal.ClassLiteral<global::be.apb.standards.smoa.schema.v1.SingleMessage>.Value, global::ikvm.@internal.ClassLiteral<global::be.apb.standards.smoa.schema.v1.SingleMessage>.Value);
-				global::be.apb.gfddpp.common.utils.SingleMessageWrapper wrapper = new global::be.apb.gfddpp.common.utils.SingleMessageWrapper((global::be.apb.standards.smoa.schema.v1.SingleMessage)helper.toObject(response));
-				global::be.apb.standards.smoa.schema.v1.MedicationSchemeEntriesResponse entriesResponse = (global::be.apb.standards.smoa.schema.v1.MedicationSchemeEntriesResponse)wrapper.getEvents().@get(0);
+				global::be.business.connector.core.utils.MarshallerHelper helper = new global::be.business.connector.core.utils.MarshallerHelper(global::ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.v1.SingleMessage>.Value, global::ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.v1.SingleMessage>.Value);
+				global::be.cyrevia.gfddpp.common.utils.SingleMessageWrapper wrapper = new global::be.cyrevia.gfddpp.common.utils.SingleMessageWrapper((global::be.cyrevia.standards.smoa.schema.v1.SingleMessage)helper.toObject(response));
+				global::be.cyrevia.standards.smoa.schema.v1.MedicationSchemeEntriesResponse entriesResponse = (global::be.cyrevia.standards.smoa.schema.v1.MedicationSchemeEntriesResponse)wrapper.getEvents().@get(0);
 				// Maps with null and 10 as the last two arguments; what they control is decided by
 				// MappingUtils.
 				return global::be.business.connector.gfddpp.utils.MappingUtils.mapMedicationSchemeEntriesResponse(entriesResponse, null, 10);
@@ -162,20 +162,20 @@ namespace be.business.connector.gfddpp.pcdh.mock
 			// Validated before the resource is loaded, so invalid input fails before any file
 			// access.
 			byte[] response = getResponse("MOCK_GETDATATYPE");
-			global::be.business.connector.core.utils.MarshallerHelper helper = new global::be.business.connector.core.utils.MarshallerHelper(global::ikvm.@internal.ClassLiteral<global::be.apb.standards.smoa.schema.v1.SingleMessage>.Value, global::ikvm.@internal.ClassLiteral<global::be.apb.standards.smoa.schema.v1.SingleMessage>.Value);
-			global::be.apb.standards.smoa.schema.v1.SingleMessage message = (global::be.apb.standards.smoa.schema.v1.SingleMessage)helper.toObject(response);
-			global::be.apb.gfddpp.common.utils.SingleMessageWrapper wrapper = new global::be.apb.gfddpp.common.utils.SingleMessageWrapper(message);
-			global::be.apb.standards.smoa.schema.model.v1.ObjectFactory factory = new global::be.apb.standards.smoa.schema.model.v1.ObjectFactory();
-			global::be.apb.standards.smoa.schema.model.v1.MinSetPatient patient = factory.createMinSetPatient();
-			global::be.apb.standards.smoa.schema.id.v1.InssIdType inssId = new global::be.apb.standards.smoa.schema.id.v1.InssIdType();
+			global::be.business.connector.core.utils.MarshallerHelper helper = new global::be.business.connector.core.utils.MarshallerHelper(global::ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.v1.SingleMessage>.Value, global::ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.v1.SingleMessage>.Value);
+			global::be.cyrevia.standards.smoa.schema.v1.SingleMessage message = (global::be.cyrevia.standards.smoa.schema.v1.SingleMessage)helper.toObject(response);
+			global::be.cyrevia.gfddpp.common.utils.SingleMessageWrapper wrapper = new global::be.cyrevia.gfddpp.common.utils.SingleMessageWrapper(message);
+			global::be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory factory = new global::be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory();
+			global::be.cyrevia.standards.smoa.schema.model.v1.MinSetPatient patient = factory.createMinSetPatient();
+			global::be.cyrevia.standards.smoa.schema.id.v1.InssIdType inssId = new global::be.cyrevia.standards.smoa.schema.id.v1.InssIdType();
 			inssId.setId(patientId);
-			patient.setPersonId((global::be.apb.standards.smoa.schema.id.v1.AbstractPersonIdType)inssId);
-			global::java.util.List events = wrapper.getAllEventsOfType(global::ikvm.@internal.ClassLiteral<global::be.apb.standards.smoa.schema.v1.MedicationHistoryEvent>.Value);
+			patient.setPersonId((global::be.cyrevia.standards.smoa.schema.id.v1.AbstractPersonIdType)inssId);
+			global::java.util.List events = wrapper.getAllEventsOfType(global::ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.v1.MedicationHistoryEvent>.Value);
 			// Only the first MedicationHistoryEvent and its first data location get the patient;
 			// the file must hold at least one of each or get(0) throws.
-			global::java.util.List dataLocations = ((global::be.apb.standards.smoa.schema.v1.MedicationHistoryEvent)events.@get(0)).getDataLocation();
-			global::be.apb.standards.smoa.schema.model.v1.ObjectFactory patientFactory = new global::be.apb.standards.smoa.schema.model.v1.ObjectFactory();
-			((global::be.apb.standards.smoa.schema.model.v1.DataLocationType)dataLocations.@get(0)).setAbstractPatient(patientFactory.createAbstractPatient((global::be.apb.standards.smoa.schema.model.v1.AbstractPatientType)patient));
+			global::java.util.List dataLocations = ((global::be.cyrevia.standards.smoa.schema.v1.MedicationHistoryEvent)events.@get(0)).getDataLocation();
+			global::be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory patientFactory = new global::be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory();
+			((global::be.cyrevia.standards.smoa.schema.model.v1.DataLocationType)dataLocations.@get(0)).setAbstractPatient(patientFactory.createAbstractPatient((global::be.cyrevia.standards.smoa.schema.model.v1.AbstractPatientType)patient));
 			return global::java.lang.String.newhelper(helper.toXMLByteArray((object)message));
 		}
 

@@ -2,10 +2,10 @@ using System;
 using System.Text;
 using java.util;
 using javax.xml.datatype;
-using be.apb.gfddpp.common.exceptions;
-using be.apb.standards.smoa.schema.id.v1;
-using be.apb.standards.smoa.schema.model.v1;
-using be.apb.standards.smoa.schema.v1;
+using be.cyrevia.gfddpp.common.exceptions;
+using be.cyrevia.standards.smoa.schema.id.v1;
+using be.cyrevia.standards.smoa.schema.model.v1;
+using be.cyrevia.standards.smoa.schema.v1;
 using be.business.connector.gfddpp.domain;
 using be.business.connector.gfddpp.tipsystem.status.offline.queue;
 using be.business.connector.gfddpp.utils;
@@ -22,7 +22,7 @@ namespace be.business.connector.gfddpp.tipsystem.mock
 	/// </summary>
 	public class TIPSystemIntegrationModuleMock : TIPSystemIntegrationModuleImpl
 	{
-		private HeaderType createHeader(string pharmacyId, DatatypeFactory datatypeFactory, be.apb.standards.smoa.schema.v1.ObjectFactory of)
+		private HeaderType createHeader(string pharmacyId, DatatypeFactory datatypeFactory, be.cyrevia.standards.smoa.schema.v1.ObjectFactory of)
 		{
 			HeaderType headerType = of.createHeaderType();
 			GregorianCalendar gregorianCalendar = new GregorianCalendar();
@@ -33,7 +33,7 @@ namespace be.business.connector.gfddpp.tipsystem.mock
 			NihiiIdType nihiiIdType = new NihiiIdType();
 			nihiiIdType.setNihiiPharmacyNumber(pharmacyId);
 			referencePharmacyType.setPharmacyId(nihiiIdType);
-			be.apb.standards.smoa.schema.model.v1.ObjectFactory objectFactory = new be.apb.standards.smoa.schema.model.v1.ObjectFactory();
+			be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory objectFactory = new be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory();
 			senderType.setAbstractPharmacy(objectFactory.createAbstractPharmacy(referencePharmacyType));
 			return headerType;
 		}
@@ -109,9 +109,9 @@ namespace be.business.connector.gfddpp.tipsystem.mock
 					// The header pharmacy number is overwritten with the fixed test value
 					// regardless of what the message carried.
 					singleMessageInfo.setHeaderNihiiPharmacyId(pharmacyId);
-					be.ehealth.apb.gfddpp.services.tipsystem.SimpleResponseType simpleResponseType = new be.ehealth.apb.gfddpp.services.tipsystem.SimpleResponseType();
-					simpleResponseType.setStatus(new be.ehealth.apb.gfddpp.services.tipsystem.StatusType());
-					simpleResponseType.getStatus().setCode(be.apb.gfddpp.common.status.StatusCode.TIP_200.name());
+					be.ehealth.cyrevia.gfddpp.services.tipsystem.SimpleResponseType simpleResponseType = new be.ehealth.cyrevia.gfddpp.services.tipsystem.SimpleResponseType();
+					simpleResponseType.setStatus(new be.ehealth.cyrevia.gfddpp.services.tipsystem.StatusType());
+					simpleResponseType.getStatus().setCode(be.cyrevia.gfddpp.common.status.StatusCode.TIP_200.name());
 					TIPSystemIntegrationModuleImpl.RegisterEventResponse registerEventResponse = new TIPSystemIntegrationModuleImpl.RegisterEventResponse(this);
 					registerEventResponse.setSingleMessageInfo(singleMessageInfo);
 					registerEventResponse.setTipResponse(simpleResponseType);
@@ -193,10 +193,10 @@ namespace be.business.connector.gfddpp.tipsystem.mock
 		/// </summary>
 		public override string getStatusMessages(string sGuid, string dGuid)
 		{
-			be.apb.standards.smoa.schema.v1.ObjectFactory objectFactory = new be.apb.standards.smoa.schema.v1.ObjectFactory();
-			be.apb.standards.smoa.schema.model.v1.ObjectFactory objectFactory2 = new be.apb.standards.smoa.schema.model.v1.ObjectFactory();
+			be.cyrevia.standards.smoa.schema.v1.ObjectFactory objectFactory = new be.cyrevia.standards.smoa.schema.v1.ObjectFactory();
+			be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory objectFactory2 = new be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory();
 			// The identifier factory is created but not used.
-			new be.apb.standards.smoa.schema.id.v1.ObjectFactory();
+			new be.cyrevia.standards.smoa.schema.id.v1.ObjectFactory();
 			string result;
 			try
 			{

@@ -41,9 +41,6 @@ namespace be.business.connector.gfddpp.tipsystem.threading {
 			LOG.info("GET KEY START");
 			try {
 				be.ehealth.technicalconnector.service.kgss.domain.KeyResult key = pcdhModule.getKeyFromKgss(encryptionId, etkKey);
-				// The flag is set once the fetch returns without throwing, before the cache put;
-				// if the fetch throws, it stays false.
-				setErrorOccured(true);
 				LOG.info(new java.lang.StringBuilder("PUT KGSS ID IN ELEMENT: ").append(encryptionId).toString());
 				// Cache key is the encryption id string, the same value the decryptor threads look
 				// up.
@@ -51,9 +48,12 @@ namespace be.business.connector.gfddpp.tipsystem.threading {
 				LOG.info(new java.lang.StringBuilder("PUT KGSS ELEMENT IN CACHE: ").append(encryptionId).toString());
 				kgssCache.put(element);
 			} catch (be.business.connector.core.exceptions.IntegrationModuleException e) {
+				// The flag is set only when the fetch fails.
+				setErrorOccured(true);
 				LOG.error(new java.lang.StringBuilder("Exception - Call KGSS - encryptionId: ").append(encryptionId).toString());
 				LOG.error("Exception occured in KGSSTHREAD", e);
 			} catch (System.Exception e) {
+				setErrorOccured(true);
 				LOG.error("Exception occured in KGSSTHREAD:", e);
 			}
 			long end = java.lang.System.currentTimeMillis();

@@ -6,23 +6,23 @@ namespace be.business.connector.gfddpp.tipsystem.threading {
 	/// </summary>
 	public class ProductDecryptorThread : java.lang.Thread {
 		private static readonly org.apache.log4j.Logger LOG;
-		private be.apb.standards.smoa.schema.model.v1.MedicationHistoryType medicationHistoryType;
+		private be.cyrevia.standards.smoa.schema.model.v1.MedicationHistoryType medicationHistoryType;
 		private byte[] encoded;
-		private be.apb.gfddpp.common.utils.JaxContextCentralizer jaxContextCentralizer;
+		private be.cyrevia.gfddpp.common.utils.JaxContextCentralizer jaxContextCentralizer;
 		private java.util.concurrent.Semaphore available;
 		private net.sf.ehcache.Cache kgssCache;
 		public static void EnsureProductLoaded() {
 		}
 
-		public ProductDecryptorThread(java.util.concurrent.Semaphore available, be.apb.standards.smoa.schema.model.v1.MedicationHistoryType medicationHistoryType, byte[] encoded, be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl pcdhModule, net.sf.ehcache.Cache kgssCache) {
-			jaxContextCentralizer = be.apb.gfddpp.common.utils.JaxContextCentralizer.getInstance();
+		public ProductDecryptorThread(java.util.concurrent.Semaphore available, be.cyrevia.standards.smoa.schema.model.v1.MedicationHistoryType medicationHistoryType, byte[] encoded, be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl pcdhModule, net.sf.ehcache.Cache kgssCache) {
+			jaxContextCentralizer = be.cyrevia.gfddpp.common.utils.JaxContextCentralizer.getInstance();
 			this.available = available;
 			this.medicationHistoryType = medicationHistoryType;
 			this.encoded = encoded;
 			this.kgssCache = kgssCache;
 		}
 
-		private be.ehealth.technicalconnector.service.kgss.domain.KeyResult getKey(be.apb.standards.smoa.schema.model.v1.EncryptedContentType encryptedContent) {
+		private be.ehealth.technicalconnector.service.kgss.domain.KeyResult getKey(be.cyrevia.standards.smoa.schema.model.v1.EncryptedContentType encryptedContent) {
 			// Stays null when the key id is not cached; the unseal then receives a null key.
 			be.ehealth.technicalconnector.service.kgss.domain.KeyResult key = null;
 			LOG.info(new java.lang.StringBuilder("GET KEY FROM CACHE FOR ID: ").append(encryptedContent.getEncryptionKeyId()).toString());
@@ -33,7 +33,7 @@ namespace be.business.connector.gfddpp.tipsystem.threading {
 			return key;
 		}
 
-		private be.apb.gfddpp.common.utils.JaxContextCentralizer getJaxContextCentralizer() {
+		private be.cyrevia.gfddpp.common.utils.JaxContextCentralizer getJaxContextCentralizer() {
 			return jaxContextCentralizer;
 		}
 
@@ -45,8 +45,8 @@ namespace be.business.connector.gfddpp.tipsystem.threading {
 			// Entries without encrypted content are left unchanged, but the permit is still
 			// released.
 			if (medicationHistoryType.getEncryptedContent() != null) {
-				be.apb.standards.smoa.schema.model.v1.EncryptedContentType encryptedContent = medicationHistoryType.getEncryptedContent();
-				be.apb.standards.smoa.schema.model.v1.HistoryProductType product = null;
+				be.cyrevia.standards.smoa.schema.model.v1.EncryptedContentType encryptedContent = medicationHistoryType.getEncryptedContent();
+				be.cyrevia.standards.smoa.schema.model.v1.HistoryProductType product = null;
 				if (encryptedContent != null) {
 					try {
 						byte[] sealedProduct = encryptedContent.getProduct();
@@ -57,13 +57,13 @@ namespace be.business.connector.gfddpp.tipsystem.threading {
 						// Logs the full unsealed product at debug level.
 						LOG.debug(new java.lang.StringBuilder("******************* convertEncryptedContentToProduct product unsealed: ").append(java.lang.String.newhelper(unsealedProduct)).append(" ***********************").toString());
 						// Unmarshals the unsealed bytes as a HistoryProductType.
-						product = (be.apb.standards.smoa.schema.model.v1.HistoryProductType)getJaxContextCentralizer().toObject(ikvm.@internal.ClassLiteral<be.apb.standards.smoa.schema.model.v1.HistoryProductType>.Value, unsealedProduct);
-					} catch (be.apb.gfddpp.common.exceptions.GFDDPPException e) {
-						be.apb.standards.smoa.schema.id.v1.EntityIdType entityId = (be.apb.standards.smoa.schema.id.v1.EntityIdType)medicationHistoryType.getEntityId();
+						product = (be.cyrevia.standards.smoa.schema.model.v1.HistoryProductType)getJaxContextCentralizer().toObject(ikvm.@internal.ClassLiteral<be.cyrevia.standards.smoa.schema.model.v1.HistoryProductType>.Value, unsealedProduct);
+					} catch (be.cyrevia.gfddpp.common.exceptions.GFDDPPException e) {
+						be.cyrevia.standards.smoa.schema.id.v1.EntityIdType entityId = (be.cyrevia.standards.smoa.schema.id.v1.EntityIdType)medicationHistoryType.getEntityId();
 						LOG.error(new java.lang.StringBuilder("can not convert product : ").append(entityId.getId()).toString());
 						LOG.error(java.lang.Throwable.instancehelper_getMessage(e), e);
 					} catch (be.business.connector.core.exceptions.IntegrationModuleException e) {
-						be.apb.standards.smoa.schema.id.v1.EntityIdType entityId = (be.apb.standards.smoa.schema.id.v1.EntityIdType)medicationHistoryType.getEntityId();
+						be.cyrevia.standards.smoa.schema.id.v1.EntityIdType entityId = (be.cyrevia.standards.smoa.schema.id.v1.EntityIdType)medicationHistoryType.getEntityId();
 						LOG.error(new java.lang.StringBuilder("can not convert product : ").append(entityId.getId()).toString());
 						LOG.error(e.getMessage(), e);
 					} catch (System.Exception e) {

@@ -17,6 +17,7 @@ namespace be.business.connector.PcdhIntegration
     using be.business.connector.core.utils;
     using be.business.connector.gfddpp.domain;
     using be.business.connector.gfddpp.domain.medicationscheme.protocol;
+    using be.business.connector.gfddpp.pcdh;
     using be.business.connector.gfddpp.tipsystem.threading;
     using be.business.connector.gfddpp.utils;
     using be.business.connector.projects.common.services.pcdh;

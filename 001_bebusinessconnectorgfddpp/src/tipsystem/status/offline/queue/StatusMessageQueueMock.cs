@@ -5,23 +5,23 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue {
 	/// concurrent callers must coordinate.
 	/// </summary>
 	public class StatusMessageQueueMock : StatusMessageQueue {
-		private be.apb.gfddpp.common.utils.SingleMessageBuilder smb;
+		private be.cyrevia.gfddpp.common.utils.SingleMessageBuilder smb;
 		private static java.util.ArrayList queue;
 		public static void EnsureQueueLoaded() {
 		}
 
 		public StatusMessageQueueMock() {
-			smb = new be.apb.gfddpp.common.utils.SingleMessageBuilder();
+			smb = new be.cyrevia.gfddpp.common.utils.SingleMessageBuilder();
 		}
 
 		public override bool isEmpty() {
 			return queue.isEmpty();
 		}
 
-		public override be.apb.standards.smoa.schema.model.v1.StatusMessageType @remove() {
+		public override be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType @remove() {
 			// Takes from index 0, so messages come out in the order they were added; throws on an
 			// empty list.
-			return (be.apb.standards.smoa.schema.model.v1.StatusMessageType)queue.@remove(0);
+			return (be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType)queue.@remove(0);
 		}
 
 		static StatusMessageQueueMock() {
@@ -29,7 +29,7 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue {
 			queue = new java.util.ArrayList();
 		}
 
-		public override bool @add(be.apb.standards.smoa.schema.model.v1.StatusMessageType statusMessage) {
+		public override bool @add(be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType statusMessage) {
 			queue.@add(statusMessage);
 			return true;
 		}
@@ -37,7 +37,7 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue {
 		/// <summary>
 		/// Returns null instead of throwing when the queue is empty.
 		/// </summary>
-		public override be.apb.standards.smoa.schema.model.v1.StatusMessageType poll() {
+		public override be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType poll() {
 			if (!isEmpty()) {
 				return @remove();
 			}
