@@ -1,76 +1,8 @@
-Imports System.IO
-Imports be.business.connector.core.utils
-
 ''' <summary>
 ''' Recipe, MyCareNet, session and chapter IV jobs through the form. Config mode runs on a configuration whose
 ''' data directory is a temporary folder; mock mode runs on the shipped defaults.
 ''' </summary>
 Public Class ConnectorJobsTests
-
-    Private Shared Function ConfigFolder() As String
-        For Each start As String In {AppDomain.CurrentDomain.BaseDirectory, Directory.GetCurrentDirectory()}
-            Dim d As New DirectoryInfo(start)
-            While d IsNot Nothing AndAlso Not File.Exists(Path.Combine(d.FullName, "002_ExecutorTool", "config", "config.properties"))
-                d = d.Parent
-            End While
-            If d IsNot Nothing Then Return Path.Combine(d.FullName, "002_ExecutorTool", "config").Replace("\", "/")
-        Next
-        Throw New FileNotFoundException("002_ExecutorTool/config not found")
-    End Function
-
-    ''' <summary>A configuration like the shipped one, with its data directory in a temporary folder (made once).</summary>
-    Private Shared ReadOnly ConfigArguments As New Lazy(Of String)(
-        Function()
-            Dim dir As String = Path.Combine(Path.GetTempPath(), "connectorjobs-" & Guid.NewGuid().ToString("N")).Replace("\", "/")
-            Directory.CreateDirectory(dir)
-            Dim cfg As String = File.ReadAllText(ConfigFolder() & "/config.properties") _
-                .Replace("${config.dir}/recipe", ConfigFolder() & "/recipe").Replace("data.dir=${config.dir}/data", "data.dir=" & dir & "/data")
-            File.WriteAllText(dir & "/config.properties", cfg)
-            Return "-config=" & dir & "/config.properties -configValidation=" & ConfigFolder() & "/validation.properties"
-        End Function)
-
-    Private Shared Function Open(mock As Boolean) As ExecutorTool
-        FormHarness.Arguments = If(mock, "-mock=true", ConfigArguments.Value)
-        Dim form As New ExecutorTool()
-        form.Show()
-        Application.DoEvents()
-        form.GetRecipeModule(False)
-        ' Recipe statuses and feedback are kept in the data directory: start from the shipped prescriptions.
-        Dim state As String = Path.Combine(PropertyHandler.getInstance().getProperty("data.dir"), "recipe")
-        If Directory.Exists(state) Then Directory.Delete(state, True)
-        Return form
-    End Function
-
-    ''' <summary>Brings the button's tab pages to the front, then clicks it, answering its dialogs.</summary>
-    Private Shared Function Press(b As Button, Optional answer As Action(Of Form) = Nothing) As String
-        Dim c As Control = b
-        While c IsNot Nothing
-            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
-            c = c.Parent
-        End While
-        Application.DoEvents()
-        Return String.Join(" | ", FormHarness.Answering(Sub() b.PerformClick(), answer))
-    End Function
-
-    Private Shared Function Typing(text As String) As Action(Of Form)
-        Return Sub(f As Form)
-                   Dim boxes As New List(Of Control)
-                   Dim walk As Action(Of Control) = Sub(p As Control)
-                                                        For Each x As Control In p.Controls
-                                                            If TypeOf x Is TextBox Then boxes.Add(x)
-                                                            walk(x)
-                                                        Next
-                                                    End Sub
-                   walk(f)
-                   If boxes.Count > 0 Then boxes(0).Text = text
-               End Sub
-    End Function
-
-    Private Shared Function SessionOpen() As ExecutorTool
-        Dim form As ExecutorTool = Open(False)
-        Assert.Equal("", Press(form.btnCreateSession))
-        Return form
-    End Function
 
     <Fact>
     Public Sub GetPrescriptionFillsTheFormAndRefusesAnUnknownRid()

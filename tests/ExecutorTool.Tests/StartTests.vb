@@ -1,11 +1,11 @@
 Public Class StartTests
 
     <Fact>
-    Public Sub FormOpensWithItsSixTabs()
-        Dim form As New ExecutorTool()
-        form.Show()
-        Application.DoEvents()
-        Assert.Equal(6, form.TabControl2.TabPages.Count)
-        form.Close()
+    Public Sub FormStartsInBothModesWithItsSixTabs()
+        For Each mock As Boolean In {True, False}
+            Dim form As ExecutorTool = Open(mock)
+            Assert.Equal(6, form.TabControl2.TabPages.Count)
+            form.Close()
+        Next
     End Sub
 End Class

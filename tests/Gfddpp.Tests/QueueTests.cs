@@ -38,15 +38,15 @@ public class QueueTests
 	[Fact]
 	public void AMessageThatCannotBeSentStaysOnTheQueue()
 	{
-		H7.Config();
+		H7.Config(1);
 		Empty();
 		TIPSystemIntegrationModule tip = new TIPSystemIntegrationModuleImpl();
+		// TIP 999 is configured but cannot be reached: the first run (after 1 s) fails and retries after 2 s.
 		tip.registerData(H7.Dispensation(H7.Patient(), "Cetirizine"), "999", false, ThreeStateBoolean.NULL);
-		H7.Send();
-		MessageQueue queue = H7.Queue();
-		Assert.Equal(1, queue.size());
-		Assert.False(queue.isFirstItemLocked());
+		Thread.Sleep(2500);
 		tip.shutdownGracefully();
+		Assert.Equal(1, H7.Queue().size());
+		Empty();
 	}
 
 	[Fact]
@@ -64,6 +64,20 @@ public class QueueTests
 		StatusMessageType status = new StatusMessageQueue(PropertyHandler.getInstance(), EncryptionUtils.getInstance()).poll();
 		Assert.Equal(H7.DGuid(ids), status.getSubjectReference().getDispensationGUID());
 		Assert.Equal("TIP_404", status.getMessageInformation().getMessageSubType());
+		tip.shutdownGracefully();
+	}
+
+	[Fact]
+	public void AnInvalidMessageMovesToTheInvalidFolder()
+	{
+		H7.Config();
+		Empty();
+		TIPSystemIntegrationModule tip = new TIPSystemIntegrationModuleImpl();
+		// Queued as it was typed; found invalid (no prescription id) when it is to be sent.
+		tip.archivePrescription("");
+		H7.Send();
+		Assert.True(H7.Queue().isEmpty());
+		Assert.NotEmpty(Directory.GetFiles(H7.Folder("INVALID_FOLDER"), "*.xml"));
 		tip.shutdownGracefully();
 	}
 }

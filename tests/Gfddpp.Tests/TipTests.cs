@@ -35,11 +35,15 @@ internal static class H7
 
 	internal static void Mock() => ApplicationConfig.getInstance().initialize(Path.Combine(dir.Value, "default.properties"), null);
 
-	/// <summary>Configuration mode with a session; timer 0 leaves the queue to the test (QueueControle does not start), else every timer seconds.</summary>
+	/// <summary>
+	/// Configuration mode with a session. Timer 0 leaves the queue to the test (QueueControle cannot start, retries do not wait);
+	/// another timer runs the queue (a folder of its own) every timer seconds.
+	/// </summary>
 	internal static void Config(int timer = 0)
 	{
 		string file = Path.Combine(dir.Value, "config" + timer + ".properties");
-		File.WriteAllText(file, File.ReadAllText(Path.Combine(dir.Value, "config.properties")).Replace("MESSAGE_QUEUE_TIMER=30", "MESSAGE_QUEUE_TIMER=" + timer));
+		File.WriteAllText(file, File.ReadAllText(Path.Combine(dir.Value, "config.properties")).Replace("MESSAGE_QUEUE_TIMER=30", "MESSAGE_QUEUE_TIMER=" + timer)
+			.Replace("/queue\n", timer == 0 ? "/queue\n" : "/queue" + timer + "\n"));
 		ApplicationConfig.getInstance().initialize(file, Path.Combine(dir.Value, "validation.properties"));
 		Session.getInstance().createSession(null);
 	}

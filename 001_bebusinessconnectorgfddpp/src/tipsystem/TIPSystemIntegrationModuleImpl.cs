@@ -67,15 +67,13 @@ namespace be.business.connector.gfddpp.tipsystem
         /// </summary>
         public class RegisterEventResponse : Object
         {
-            private TIPSystemIntegrationModuleImpl outer;
-
             private SingleMessageInfo singleMessageInfo;
 
             private SimpleResponseType tipResponse;
 
+            // Made by its module (a Java inner class).
             public RegisterEventResponse(TIPSystemIntegrationModuleImpl outer)
             {
-                this.outer = outer;
             }
 
             public virtual SingleMessageInfo getSingleMessageInfo() => singleMessageInfo;
