@@ -30,13 +30,14 @@ Public Module FormHarness
         Throw New FileNotFoundException("002_ExecutorTool/config not found")
     End Function
 
-    ''' <summary>A configuration like the shipped one, with its data directory in a temporary folder (made once).</summary>
+    ''' <summary>A configuration like the shipped one, with its data directory in a temporary folder and a one second
+    ''' queue period (made once).</summary>
     Public ReadOnly ConfigArguments As New Lazy(Of String)(
         Function()
             Dim dir As String = Path.Combine(Path.GetTempPath(), "connectorjobs-" & Guid.NewGuid().ToString("N")).Replace("\", "/")
             Directory.CreateDirectory(dir)
             Dim cfg As String = File.ReadAllText(ConfigFolder() & "/config.properties") _
-                .Replace("${config.dir}/recipe", ConfigFolder() & "/recipe").Replace("data.dir=${config.dir}/data", "data.dir=" & dir & "/data")
+                .Replace("${config.dir}/recipe", ConfigFolder() & "/recipe").Replace("data.dir=${config.dir}/data", "data.dir=" & dir & "/data").Replace("MESSAGE_QUEUE_TIMER=30", "MESSAGE_QUEUE_TIMER=1")
             File.WriteAllText(dir & "/config.properties", cfg)
             Return "-config=" & dir & "/config.properties -configValidation=" & ConfigFolder() & "/validation.properties"
         End Function)
