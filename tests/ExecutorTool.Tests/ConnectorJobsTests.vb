@@ -1,3 +1,4 @@
+Imports be.business.connector.core.utils
 ''' <summary>
 ''' Recipe, MyCareNet, session and chapter IV jobs through the form. Config mode runs on a configuration whose
 ''' data directory is a temporary folder; mock mode runs on the shipped defaults.
@@ -129,5 +130,24 @@ Public Class ConnectorJobsTests
             Assert.Contains("<value>10050881001</value>", form.txtConsultResponse.Text)
             form.Close()
         Next
+    End Sub
+
+    <Fact>
+    Public Sub KeystoreSavesTakeEffectOnTheNextSession()
+        Dim form As ExecutorTool = SessionOpen()
+        Assert.Contains("Fill in", Press(form.btnSystemKeystoreSave))
+        form.txtSystemKeystorePass.Text = "Secret1"
+        form.txtSystemKeystoreFile.Text = "other.keystore"
+        form.txtSystemkeystoreDir.Text = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N")) & "/"
+        form.txtSystemkeystoreKboRiziv.Text = "62599246"
+        Assert.Contains("System keystore information has been saved.", Press(form.btnSystemKeystoreSave))
+        Press(form.btnCreateSession)
+        Assert.Contains("<saml:AttributeValue>62599246</saml:AttributeValue>", form.txtSamlToken.Text)
+        form.txtOldSystemKeystorePass.Text = "Password1"
+        form.txtOldSystemKeystoreFile.Text = "system.keystore"
+        form.txtOldSystemkeystoreDir.Text = PropertyHandler.getInstance().getProperty("KEYSTORE_DIR")
+        form.txtOldSystemkeystoreKboRiziv.Text = "62599147"
+        Assert.Contains("Previous System keystore information has been saved.", Press(form.btnOldSystemkeystoreSave))
+        form.Close()
     End Sub
 End Class
