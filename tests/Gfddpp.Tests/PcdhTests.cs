@@ -17,8 +17,8 @@ public class PcdhTests
 	private static Events Registered(string patient, string product)
 	{
 		TIPSystemIntegrationModule tip = new TIPSystemIntegrationModuleImpl();
-		Events ids = H7.Ids(tip.registerData(H7.Dispensation(patient, product), "", false, ThreeStateBoolean.NULL));
-		H7.Send();
+		Events ids = ModuleSetup.Ids(tip.registerData(ModuleSetup.Dispensation(patient, product), "", false, ThreeStateBoolean.NULL));
+		ModuleSetup.Send();
 		tip.shutdownGracefully();
 		return ids;
 	}
@@ -26,13 +26,13 @@ public class PcdhTests
 	[Fact]
 	public void GetDataTypesNamesTheRegisteredTypesAndRefusesAnEmptyPatientId()
 	{
-		H7.Mock();
+		ModuleSetup.Mock();
 		PCDHIntegrationModule mock = new PCDHIntegrationModuleMock();
 		Assert.Contains("85000", mock.getDataTypes("INSS", "85000000129", false, ThreeStateBoolean.NULL));
 
-		H7.Config();
+		ModuleSetup.Config();
 		PCDHIntegrationModule pcdh = new PCDHIntegrationModuleImpl();
-		string patient = H7.Patient();
+		string patient = ModuleSetup.Patient();
 		Assert.DoesNotContain("medicationhistory", pcdh.getDataTypes("INSS", patient, false, ThreeStateBoolean.NULL));
 		Registered(patient, "Paracetamol");
 		Assert.Contains("medicationhistory", pcdh.getDataTypes("INSS", patient, false, ThreeStateBoolean.FALSE));
@@ -43,13 +43,13 @@ public class PcdhTests
 	[Fact]
 	public void GetDataAnswersTheRegisteredProductsWithAndWithoutLocalData()
 	{
-		H7.Mock();
-		string patient = H7.Patient();
+		ModuleSetup.Mock();
+		string patient = ModuleSetup.Patient();
 		string answer = new PCDHIntegrationModuleMock().getData("INSS", patient, "medicationhistory", "FULL", false, null, false, ThreeStateBoolean.NULL);
 		Assert.Contains("Paracetamol 500 mg tablets", answer);
 		Assert.Contains(patient, answer);
 
-		H7.Config();
+		ModuleSetup.Config();
 		PCDHIntegrationModule pcdh = new PCDHIntegrationModuleImpl();
 		Registered(patient, "Amoxicillin");
 		Assert.Contains("Amoxicillin", pcdh.getData("INSS", patient, "medicationhistory", "FULL", false, null, false, ThreeStateBoolean.NULL));
@@ -63,24 +63,24 @@ public class PcdhTests
 	[Fact]
 	public void GetPharmacyDetailsNamesThePharmacyThatRegisteredTheDGuid()
 	{
-		H7.Config();
-		string patient = H7.Patient();
+		ModuleSetup.Config();
+		string patient = ModuleSetup.Patient();
 		Events ids = Registered(patient, "Paracetamol");
 		PCDHIntegrationModule pcdh = new PCDHIntegrationModuleImpl();
-		Assert.Equal(H7.Folder("KEYSTORE_RIZIV_KBO"), pcdh.getPharmacyDetails("INSS", patient, H7.DGuid(ids), "EMERGENCY", "Patient unconscious", false, ThreeStateBoolean.NULL));
+		Assert.Equal(ModuleSetup.Folder("KEYSTORE_RIZIV_KBO"), pcdh.getPharmacyDetails("INSS", patient, ModuleSetup.DGuid(ids), "EMERGENCY", "Patient unconscious", false, ThreeStateBoolean.NULL));
 		Assert.Throws<IntegrationModuleException>(() => pcdh.getPharmacyDetails("INSS", patient, "", "EMERGENCY", "Patient unconscious", false, ThreeStateBoolean.NULL));
 	}
 
 	[Fact]
 	public void MedicationSchemeTimestampsFollowTheStoredVersions()
 	{
-		H7.Mock();
+		ModuleSetup.Mock();
 		RetrieveTimestampsResponse mock = new PCDHIntegrationModuleMock().getMedicationSchemeTimestamps(new RetrieveTimestampsRequest("81112623980"));
 		Assert.Equal(3, ((SubjectTimestamp)mock.getSubjects().get(0)).getVersion());
 
-		H7.Config();
-		string subject = H7.Patient();
-		new TIPSystemIntegrationModuleImpl(false).registerMedicationSchemeEntries(H7.Entries(subject, H7.Kmehr));
+		ModuleSetup.Config();
+		string subject = ModuleSetup.Patient();
+		new TIPSystemIntegrationModuleImpl(false).registerMedicationSchemeEntries(ModuleSetup.Entries(subject, ModuleSetup.Kmehr));
 		RetrieveTimestampsRequest request = new RetrieveTimestampsRequest(subject);
 		request.setClientMessageID("c-1");
 		RetrieveTimestampsResponse response = new PCDHIntegrationModuleImpl().getMedicationSchemeTimestamps(request);
@@ -92,16 +92,16 @@ public class PcdhTests
 	[Fact]
 	public void MedicationSchemeEntriesGiveBackTheStoredBusinessData()
 	{
-		H7.Mock();
+		ModuleSetup.Mock();
 		FetchDataEntriesResponse mock = new PCDHIntegrationModuleMock().getMedicationSchemeEntries(new FetchDataEntriesRequest("81112623980", true));
 		Assert.Equal(3, mock.getVersion());
 
-		H7.Config();
-		string subject = H7.Patient();
-		new TIPSystemIntegrationModuleImpl(false).registerMedicationSchemeEntries(H7.Entries(subject, H7.Kmehr));
+		ModuleSetup.Config();
+		string subject = ModuleSetup.Patient();
+		new TIPSystemIntegrationModuleImpl(false).registerMedicationSchemeEntries(ModuleSetup.Entries(subject, ModuleSetup.Kmehr));
 		FetchDataEntriesResponse response = new PCDHIntegrationModuleImpl().getMedicationSchemeEntries(new FetchDataEntriesRequest(subject, true));
 		DataEntry entry = (DataEntry)((Node)response.getNodes().get(0)).getDataEntries().get(0);
-		Assert.Equal(H7.Kmehr, Encoding.UTF8.GetString(entry.getBusinessData()));
+		Assert.Equal(ModuleSetup.Kmehr, Encoding.UTF8.GetString(entry.getBusinessData()));
 		Assert.Equal(400, new PCDHIntegrationModuleImpl().getMedicationSchemeEntries(new FetchDataEntriesRequest("", true)).getStatus().getCode());
 	}
 }

@@ -18,7 +18,7 @@ using be.ehealth.technicalconnector.session;
 using Xunit;
 
 /// <summary>The shipped configuration in a temp copy (its own data folder), the two start modes and sample messages.</summary>
-internal static class H7
+internal static class ModuleSetup
 {
 	private static readonly Lazy<string> dir = new Lazy<string>(() =>
 	{
@@ -94,51 +94,51 @@ public class TipTests
 	[Fact]
 	public void RegisterDataGivesNewGuidsAndQueuesTheMessage()
 	{
-		H7.Mock();
-		Events mock = H7.Ids(new TIPSystemIntegrationModuleMock().registerData(H7.Dispensation(H7.Patient(), "Paracetamol"), "", false, ThreeStateBoolean.TRUE));
-		Assert.False(string.IsNullOrEmpty(H7.DGuid(mock)));
+		ModuleSetup.Mock();
+		Events mock = ModuleSetup.Ids(new TIPSystemIntegrationModuleMock().registerData(ModuleSetup.Dispensation(ModuleSetup.Patient(), "Paracetamol"), "", false, ThreeStateBoolean.TRUE));
+		Assert.False(string.IsNullOrEmpty(ModuleSetup.DGuid(mock)));
 
-		H7.Config();
+		ModuleSetup.Config();
 		TIPSystemIntegrationModule tip = new TIPSystemIntegrationModuleImpl();
-		int queued = H7.Queue().size();
-		Events ids = H7.Ids(tip.registerData(H7.Dispensation(H7.Patient(), "Paracetamol"), "0406753266", false, ThreeStateBoolean.NULL));
-		Assert.NotEqual(H7.DGuid(mock), H7.DGuid(ids));
-		Assert.Equal(queued + 1, H7.Queue().size());
+		int queued = ModuleSetup.Queue().size();
+		Events ids = ModuleSetup.Ids(tip.registerData(ModuleSetup.Dispensation(ModuleSetup.Patient(), "Paracetamol"), "0406753266", false, ThreeStateBoolean.NULL));
+		Assert.NotEqual(ModuleSetup.DGuid(mock), ModuleSetup.DGuid(ids));
+		Assert.Equal(queued + 1, ModuleSetup.Queue().size());
 		// A message whose event does not fit the call is refused.
-		Assert.Throws<IntegrationModuleException>(() => tip.updateData(H7.Dispensation(H7.Patient(), "Paracetamol"), "", false, ThreeStateBoolean.NULL));
+		Assert.Throws<IntegrationModuleException>(() => tip.updateData(ModuleSetup.Dispensation(ModuleSetup.Patient(), "Paracetamol"), "", false, ThreeStateBoolean.NULL));
 		tip.shutdownGracefully();
 	}
 
 	[Fact]
 	public void UpdateAndRevokeDataChangeWhatWasRegistered()
 	{
-		H7.Config();
+		ModuleSetup.Config();
 		TIPSystemIntegrationModule tip = new TIPSystemIntegrationModuleImpl();
 		var pcdh = new be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl();
-		string patient = H7.Patient();
-		Events ids = H7.Ids(tip.registerData(H7.Dispensation(patient, "Paracetamol"), "", false, ThreeStateBoolean.NULL));
-		H7.Send();
-		Assert.Equal(H7.DGuid(ids), H7.DGuid(H7.Ids(tip.updateData(H7.Dispensation(patient, "Ibuprofen", ids), "", false, ThreeStateBoolean.NULL))));
-		H7.Send();
+		string patient = ModuleSetup.Patient();
+		Events ids = ModuleSetup.Ids(tip.registerData(ModuleSetup.Dispensation(patient, "Paracetamol"), "", false, ThreeStateBoolean.NULL));
+		ModuleSetup.Send();
+		Assert.Equal(ModuleSetup.DGuid(ids), ModuleSetup.DGuid(ModuleSetup.Ids(tip.updateData(ModuleSetup.Dispensation(patient, "Ibuprofen", ids), "", false, ThreeStateBoolean.NULL))));
+		ModuleSetup.Send();
 		Assert.Contains("Ibuprofen", pcdh.getData("INSS", patient, "medicationhistory", "FULL", false, null, false, ThreeStateBoolean.NULL));
-		tip.revokeData(H7.Dispensation(patient, "Ibuprofen", ids), "", false, ThreeStateBoolean.NULL);
-		H7.Send();
-		Assert.DoesNotContain(H7.DGuid(ids), pcdh.getData("INSS", patient, "medicationhistory", "FULL", false, null, false, ThreeStateBoolean.NULL));
+		tip.revokeData(ModuleSetup.Dispensation(patient, "Ibuprofen", ids), "", false, ThreeStateBoolean.NULL);
+		ModuleSetup.Send();
+		Assert.DoesNotContain(ModuleSetup.DGuid(ids), pcdh.getData("INSS", patient, "medicationhistory", "FULL", false, null, false, ThreeStateBoolean.NULL));
 		tip.shutdownGracefully();
 	}
 
 	[Fact]
 	public void GetStatusMessagesShowsTipsAnswerForTheGuids()
 	{
-		H7.Mock();
+		ModuleSetup.Mock();
 		Assert.Contains("401000", new TIPSystemIntegrationModuleMock().getStatusMessages("s", "d"));
 
-		H7.Config();
+		ModuleSetup.Config();
 		TIPSystemIntegrationModule tip = new TIPSystemIntegrationModuleImpl();
-		Events ids = H7.Ids(tip.registerData(H7.Dispensation(H7.Patient(), "Paracetamol"), "", false, ThreeStateBoolean.NULL));
-		H7.Send();
-		string answer = tip.getStatusMessages(ids.getPharmaceuticalCareEventType().getSguid(), H7.DGuid(ids));
-		Assert.Contains(H7.DGuid(ids), answer);
+		Events ids = ModuleSetup.Ids(tip.registerData(ModuleSetup.Dispensation(ModuleSetup.Patient(), "Paracetamol"), "", false, ThreeStateBoolean.NULL));
+		ModuleSetup.Send();
+		string answer = tip.getStatusMessages(ids.getPharmaceuticalCareEventType().getSguid(), ModuleSetup.DGuid(ids));
+		Assert.Contains(ModuleSetup.DGuid(ids), answer);
 		Assert.Contains("TIP_200", answer);
 		tip.shutdownGracefully();
 	}
@@ -148,17 +148,17 @@ public class TipTests
 	{
 		foreach (bool mock in new[] { true, false })
 		{
-			if (mock) H7.Mock(); else H7.Config();
+			if (mock) ModuleSetup.Mock(); else ModuleSetup.Config();
 			TIPSystemIntegrationModule tip = mock ? new TIPSystemIntegrationModuleMock() : new TIPSystemIntegrationModuleImpl();
 			string rid = "BEP0" + Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper();
-			Events archived = H7.Ids(tip.archivePrescription(rid));
-			Events commented = H7.Ids(tip.archivePrescriptionComment(rid, "Delivered in two parts"));
+			Events archived = ModuleSetup.Ids(tip.archivePrescription(rid));
+			Events commented = ModuleSetup.Ids(tip.archivePrescriptionComment(rid, "Delivered in two parts"));
 			Assert.False(string.IsNullOrEmpty(archived.getArchivePrescriptionEventType().getDguid()));
 			Assert.NotEqual(archived.getArchivePrescriptionEventType().getSguid(), commented.getArchivePrescriptionCommentEventType().getSguid());
 			if (!mock)
 			{
-				H7.Send();
-				Assert.Equal(2, Directory.GetFiles(Path.Combine(H7.Folder("data.dir"), "server", "prescriptions", rid)).Length);
+				ModuleSetup.Send();
+				Assert.Equal(2, Directory.GetFiles(Path.Combine(ModuleSetup.Folder("data.dir"), "server", "prescriptions", rid)).Length);
 			}
 			tip.shutdownGracefully();
 		}
@@ -167,15 +167,15 @@ public class TipTests
 	[Fact]
 	public void RegisterMedicationSchemeEntriesStoresANewVersion()
 	{
-		H7.Mock();
-		StoreDataEntriesResponse refused = new TIPSystemIntegrationModuleMock().registerMedicationSchemeEntries(H7.Entries("", H7.Kmehr));
+		ModuleSetup.Mock();
+		StoreDataEntriesResponse refused = new TIPSystemIntegrationModuleMock().registerMedicationSchemeEntries(ModuleSetup.Entries("", ModuleSetup.Kmehr));
 		Assert.Equal(400, refused.getStatus().getCode());
-		Assert.Equal(200, new TIPSystemIntegrationModuleMock().registerMedicationSchemeEntries(H7.Entries(H7.Patient(), H7.Kmehr)).getStatus().getCode());
+		Assert.Equal(200, new TIPSystemIntegrationModuleMock().registerMedicationSchemeEntries(ModuleSetup.Entries(ModuleSetup.Patient(), ModuleSetup.Kmehr)).getStatus().getCode());
 
-		H7.Config();
+		ModuleSetup.Config();
 		TIPSystemIntegrationModule tip = new TIPSystemIntegrationModuleImpl();
-		string subject = H7.Patient();
-		StoreDataEntriesResponse stored = tip.registerMedicationSchemeEntries(H7.Entries(subject, H7.Kmehr));
+		string subject = ModuleSetup.Patient();
+		StoreDataEntriesResponse stored = tip.registerMedicationSchemeEntries(ModuleSetup.Entries(subject, ModuleSetup.Kmehr));
 		Assert.Equal(200, stored.getStatus().getCode());
 		Assert.Equal(1, stored.getVersion());
 		Assert.Equal(subject, stored.getSubjectID());
