@@ -251,9 +251,13 @@ Exception:
     Private Sub RevokeButton_Click(sender As Object, e As EventArgs) Handles RevokeButton.Click
         On Error GoTo Exception
         RevokeButton.Enabled = False
-        ' InputBox returns an empty string when cancelled, and that empty string is still sent as
-        ' the revoke reason.
-        Call GetRecipeModule(ExecutorV3.Checked).revokePrescription(GetPrescriptionRID.Text, InputBox("Revoke Reason:"))
+        ' InputBox returns an empty string when cancelled: then nothing is revoked.
+        Dim reason As String = InputBox("Revoke Reason:")
+        If reason = "" Then
+            RevokeButton.Enabled = True
+            Exit Sub
+        End If
+        Call GetRecipeModule(ExecutorV3.Checked).revokePrescription(GetPrescriptionRID.Text, reason)
         Call MessageBox.Show("Prescription " + GetPrescriptionRID.Text + " successfully revoked!", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         RevokeButton.Enabled = True
         Exit Sub
@@ -315,7 +319,7 @@ Exception:
         On Error GoTo Exception
         btnGetInsurability.Enabled = False
         Dim myResultInsurability As Insurability = GetMyCareNetModule(version2.Checked).getInsurabilityForPharmacist(insUsername.Text, insPassword.Text, insPharmacyHolder.Text, insPharmacistSSIN.Text, insPharmacyNihii.Text, insDate.Text, insType.Text, insPatient.Text, txtMutuality.Text, txtRegNrWithMu.Text, insPakgName.Text, insReference.Text, insUserReference.Text)
-        If IsDBNull(myResultInsurability) Then
+        If myResultInsurability Is Nothing Then
             Call MessageBox.Show("No Insurability!", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             InsurabilityXml.Text = myResultInsurability.getXml()

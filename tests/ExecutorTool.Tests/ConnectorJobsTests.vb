@@ -35,6 +35,8 @@ Public Class ConnectorJobsTests
         Assert.Contains("status ARCHIVED", Press(form.GetPrescriptionButton))
         Assert.Contains("cannot become REVOKED", Press(form.RevokeButton, Typing("too late")))
         form.GetPrescriptionRID.Text = "BEPPX9Y8Z7W6"
+        ' A cancelled reason prompt (an empty answer) revokes nothing.
+        Assert.DoesNotContain("successfully revoked", Press(form.RevokeButton, Typing("")))
         Assert.Contains("successfully revoked", Press(form.RevokeButton, Typing("wrong dose")))
         Assert.Contains("status REVOKED", Press(form.GetPrescriptionButton))
         form.Close()

@@ -1,4 +1,7 @@
 // The PCDH module's jobs through the module as the form creates it: mock answers, and in configuration mode what TIP registered.
+using System.Globalization;
+using System.IO;
+using System.Linq;
 using System.Text;
 using be.business.connector.core.exceptions;
 using be.business.connector.gfddpp.domain;
@@ -9,6 +12,7 @@ using be.business.connector.gfddpp.pcdh.mock;
 using be.business.connector.gfddpp.tipsystem;
 using be.business.connector.PcdhIntegration;
 using be.cyrevia.gfddpp.rtrn.registerdata;
+using org.apache.log4j;
 using Xunit;
 
 public class PcdhTests
@@ -52,12 +56,32 @@ public class PcdhTests
 		ModuleSetup.Config();
 		PCDHIntegrationModule pcdh = new PCDHIntegrationModuleImpl();
 		Registered(patient, "Amoxicillin");
-		Assert.Contains("Amoxicillin", pcdh.getData("INSS", patient, "medicationhistory", "FULL", false, null, false, ThreeStateBoolean.NULL));
+		StringWriter log = new StringWriter();
+		Logger.Writer = log;
+		Logger.getRootLogger().setLevel(Level.DEBUG);
+		try
+		{
+			Assert.Contains("Amoxicillin", pcdh.getData("INSS", patient, "medicationhistory", "FULL", false, null, false, ThreeStateBoolean.NULL));
+		}
+		finally
+		{
+			Logger.Writer = null;
+			Logger.getRootLogger().setLevel(null);
+		}
+		// Debug logging writes neither the unsealed products nor the unsealed response.
+		Assert.DoesNotContain("Amoxicillin", log.ToString());
+		Assert.DoesNotContain("<singleMessage", log.ToString());
 		Assert.DoesNotContain("Amoxicillin", pcdh.getData("INSS", patient, "medicationhistory", "FULL", true, null, false, ThreeStateBoolean.NULL));
 		byte[] local = Encoding.UTF8.GetBytes(answer.Replace("Paracetamol 500 mg tablets", "Local cough syrup"));
 		string consolidated = pcdh.getData("INSS", patient, "medicationhistory", "FULL", false, local, false, ThreeStateBoolean.NULL);
 		Assert.Contains("Amoxicillin", consolidated);
 		Assert.Contains("Local cough syrup", consolidated);
+
+		// A product key that KGSS no longer has: its fetch fails in a worker thread, and getData says so.
+		string other = ModuleSetup.Patient();
+		Registered(other, "Ibuprofen");
+		new DirectoryInfo(Path.Combine(ModuleSetup.Folder("KEYSTORE_DIR"), "kgss")).GetFiles("*.key").OrderBy(f => f.LastWriteTimeUtc).Last().Delete();
+		Assert.Throws<IntegrationModuleException>(() => pcdh.getData("INSS", other, "medicationhistory", "FULL", false, null, false, ThreeStateBoolean.NULL));
 	}
 
 	[Fact]
@@ -69,6 +93,17 @@ public class PcdhTests
 		PCDHIntegrationModule pcdh = new PCDHIntegrationModuleImpl();
 		Assert.Equal(ModuleSetup.Folder("KEYSTORE_RIZIV_KBO"), pcdh.getPharmacyDetails("INSS", patient, ModuleSetup.DGuid(ids), "EMERGENCY", "Patient unconscious", false, ThreeStateBoolean.NULL));
 		Assert.Throws<IntegrationModuleException>(() => pcdh.getPharmacyDetails("INSS", patient, "", "EMERGENCY", "Patient unconscious", false, ThreeStateBoolean.NULL));
+		// PCDH's refusal is reported, by its code, also where none of its messages is in the user's language.
+		CultureInfo culture = CultureInfo.CurrentCulture;
+		CultureInfo.CurrentCulture = new CultureInfo("it-IT");
+		try
+		{
+			Assert.Contains("PCDH_404", Assert.Throws<IntegrationModuleException>(() => pcdh.getPharmacyDetails("INSS", patient, "no-such-dguid", "EMERGENCY", "Patient unconscious", false, ThreeStateBoolean.NULL)).Message);
+		}
+		finally
+		{
+			CultureInfo.CurrentCulture = culture;
+		}
 	}
 
 	[Fact]

@@ -1,7 +1,10 @@
 // The offline queue's branches: sent on the MESSAGE_QUEUE_TIMER period, kept when TIP cannot be reached, TIP's refusal kept as a status message.
 using System.Diagnostics;
 using System.IO;
+using System.Text;
+using System.Text.RegularExpressions;
 using System.Threading;
+using System.Threading.Tasks;
 using be.business.connector.core.utils;
 using be.business.connector.gfddpp.domain;
 using be.business.connector.gfddpp.tipsystem;
@@ -73,9 +76,15 @@ public class QueueTests
 		ModuleSetup.Config();
 		Empty();
 		TIPSystemIntegrationModule tip = new TIPSystemIntegrationModuleImpl();
+		// A queued request without routing parameters names no TIP: invalid too, and not retried without end.
+		tip.registerData(ModuleSetup.Dispensation(ModuleSetup.Patient(), "Cetirizine"), "", false, ThreeStateBoolean.NULL);
+		MessageQueue queue = ModuleSetup.Queue();
+		EHealthMessage message = (EHealthMessage)queue.remove();
+		string request = Regex.Replace(Encoding.UTF8.GetString(message.getMessage()), "<routingParameters>.*?</routingParameters>", "", RegexOptions.Singleline);
+		queue.add(new EHealthMessage(message.getMethodName(), Encoding.UTF8.GetBytes(request), message.getdGuidSGuid(), message.getMessageId(), message.getPharmacyId()));
 		// Queued as it was typed; found invalid (no prescription id) when it is to be sent.
 		tip.archivePrescription("");
-		ModuleSetup.Send();
+		Assert.True(Task.Run(ModuleSetup.Send).Wait(20000));
 		Assert.True(ModuleSetup.Queue().isEmpty());
 		Assert.NotEmpty(Directory.GetFiles(ModuleSetup.Folder("INVALID_FOLDER"), "*.xml"));
 		tip.shutdownGracefully();

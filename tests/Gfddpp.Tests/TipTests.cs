@@ -12,6 +12,7 @@ using be.business.connector.gfddpp.tipsystem;
 using be.business.connector.gfddpp.tipsystem.mock;
 using be.business.connector.gfddpp.tipsystem.offline.queue;
 using be.business.connector.gfddpp.tipsystem.status.offline.queue;
+using be.business.connector.gfddpp.utils;
 using be.cyrevia.gfddpp.common.utils;
 using be.cyrevia.gfddpp.rtrn.registerdata;
 using be.ehealth.technicalconnector.session;
@@ -106,6 +107,8 @@ public class TipTests
 		Assert.Equal(queued + 1, ModuleSetup.Queue().size());
 		// A message whose event does not fit the call is refused.
 		Assert.Throws<IntegrationModuleException>(() => tip.updateData(ModuleSetup.Dispensation(ModuleSetup.Patient(), "Paracetamol"), "", false, ThreeStateBoolean.NULL));
+		// A therapeutic relationship of unknown value is left out of the authorization.
+		Assert.Null(RequestCreatorUtils.createAuthorizationParameters(false, ThreeStateBoolean.TRUE, ThreeStateBoolean.NULL, ModuleSetup.Patient(), EncryptionUtils.getInstance()).getTherapeuticalRelationShip());
 		tip.shutdownGracefully();
 	}
 

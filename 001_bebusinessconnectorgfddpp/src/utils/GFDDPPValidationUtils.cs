@@ -26,6 +26,8 @@ namespace be.business.connector.gfddpp.utils
         private const string AVAILABILITY_STATUS_KEY = "availabilityStatus";
         private const string FORMAT_CODE_KEY = "formatCode";
 
+        // One parser per thread: a DocumentBuilder is not safe for concurrent use.
+        [global::System.ThreadStatic]
         private static DocumentBuilder sourceParser;
 
         public static List validate(RetrieveTimestampsRequest retrieveTimestampsRequest)

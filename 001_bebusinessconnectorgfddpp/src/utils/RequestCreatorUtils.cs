@@ -478,9 +478,9 @@ public class RequestCreatorUtils
 	{
 		be.ehealth.cyrevia.gfddpp.services.tipsystem.AuthorizationParametersType authorizationParametersType = new be.ehealth.cyrevia.gfddpp.services.tipsystem.AuthorizationParametersType();
 		authorizationParametersType.setPatientConsent(RequestCreatorUtils.createPatientConsent(requestPatientSignature, patientConsent, patientid, encryptionUtils));
-		// Here only the wrapper object is checked. createTherapeuticalRelationShip unboxes its
-		// boolean value directly.
-		if (therapeuticalRelationShipTypeFlag != null)
+		// Left out when the flag is null or holds no boolean, as createTherapeuticalRelationShip
+		// unboxes its boolean value directly.
+		if (therapeuticalRelationShipTypeFlag != null && therapeuticalRelationShipTypeFlag.getBooleanValue() != null)
 		{
 			authorizationParametersType.setTherapeuticalRelationShip(RequestCreatorUtils.createTherapeuticalRelationShip(therapeuticalRelationShipTypeFlag));
 		}

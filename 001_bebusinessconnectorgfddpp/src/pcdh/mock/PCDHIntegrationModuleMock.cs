@@ -19,21 +19,30 @@ namespace be.business.connector.gfddpp.pcdh.mock
 		[global::IKVM.Attributes.LineNumberTable(new byte[] { 89, 114, 108, 104, 119, 98 })]
 		private byte[] getResponse(string propertyKey)
 		{
+			global::java.io.InputStream stream = null;
 			try
 			{
 				// The key maps through the property handler to a resource path; a key with no
 				// value or a missing resource fails here instead of returning empty data.
-				global::java.io.InputStream stream = global::be.business.connector.core.utils.IOUtils.getResourceAsStream(getPropertyHandler().getProperty(propertyKey));
-				// Sizes the buffer from available() and reads once, so the file is only complete
-				// if the whole stream is available and returned in a single read.
-				byte[] response = new byte[stream.available()];
-				stream.read(response);
-				return response;
+				stream = global::be.business.connector.core.utils.IOUtils.getResourceAsStream(getPropertyHandler().getProperty(propertyKey));
+				// Reads to the end of the stream, so the whole file is returned however the
+				// stream hands it out.
+				global::java.io.ByteArrayOutputStream response = new global::java.io.ByteArrayOutputStream();
+				int b;
+				while ((b = stream.read()) >= 0)
+				{
+					response.write(b);
+				}
+				return response.toByteArray();
 			}
 			catch (global::java.io.IOException ex)
 			{
 				// I/O failures become unchecked and are not mapped to IntegrationModuleException.
 				throw new global::java.lang.RuntimeException((global::System.Exception)ex);
+			}
+			finally
+			{
+				global::org.apache.commons.io.IOUtils.closeQuietly(stream);
 			}
 		}
 

@@ -35,6 +35,7 @@ namespace be.business.connector.gfddpp.tipsystem.mock
 			referencePharmacyType.setPharmacyId(nihiiIdType);
 			be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory objectFactory = new be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory();
 			senderType.setAbstractPharmacy(objectFactory.createAbstractPharmacy(referencePharmacyType));
+			headerType.setSender(senderType);
 			return headerType;
 		}
 

@@ -42,19 +42,21 @@ namespace be.business.connector.gfddpp.tipsystem.threading {
 		public override void run() {
 			// Empty input or a blank key id skips decryption and leaves the result null, but the
 			// permit is still released.
-			if (encoded.Length > 0 && org.apache.commons.lang.StringUtils.isNotBlank(encryptionKeyId)) {
-				try {
-					be.ehealth.technicalconnector.service.kgss.domain.KeyResult key = getKey(encryptionKeyId);
-					decoded = be.business.connector.core.technical.connector.utils.Crypto.unsealForUnknown(key, encoded);
-				} catch (be.business.connector.core.exceptions.IntegrationModuleException e) {
-					// Kept here and rethrown from getDecoded on the caller's thread, because an
-					// exception thrown in run would not reach it.
-					error = e;
+			try {
+				if (encoded.Length > 0 && org.apache.commons.lang.StringUtils.isNotBlank(encryptionKeyId)) {
+					try {
+						be.ehealth.technicalconnector.service.kgss.domain.KeyResult key = getKey(encryptionKeyId);
+						decoded = be.business.connector.core.technical.connector.utils.Crypto.unsealForUnknown(key, encoded);
+					} catch (be.business.connector.core.exceptions.IntegrationModuleException e) {
+						// Kept here and rethrown from getDecoded on the caller's thread, because an
+						// exception thrown in run would not reach it.
+						error = e;
+					}
 				}
+			} finally {
+				// Runs on every path, an unchecked exception from the unseal included.
+				available.release();
 			}
-			// Runs on every path except an unchecked exception from the unseal, which would leave
-			// the permit unreleased.
-			available.release();
 		}
 
 		public virtual byte[] getDecoded() {

@@ -54,8 +54,8 @@ namespace be.business.connector.gfddpp.tipsystem.threading {
 						be.ehealth.technicalconnector.service.kgss.domain.KeyResult key = getKey(encryptedContent);
 						LOG.info("GET KEY END");
 						byte[] unsealedProduct = be.business.connector.core.technical.connector.utils.Crypto.unsealForUnknown(key, sealedProduct);
-						// Logs the full unsealed product at debug level.
-						LOG.debug(new java.lang.StringBuilder("******************* convertEncryptedContentToProduct product unsealed: ").append(java.lang.String.newhelper(unsealedProduct)).append(" ***********************").toString());
+						// Logs only the size of the unsealed product, never its health data.
+						LOG.debug(new java.lang.StringBuilder("******************* convertEncryptedContentToProduct product unsealed: ").append(unsealedProduct.Length).append(" bytes ***********************").toString());
 						// Unmarshals the unsealed bytes as a HistoryProductType.
 						product = (be.cyrevia.standards.smoa.schema.model.v1.HistoryProductType)getJaxContextCentralizer().toObject(ikvm.@internal.ClassLiteral<be.cyrevia.standards.smoa.schema.model.v1.HistoryProductType>.Value, unsealedProduct);
 					} catch (be.cyrevia.gfddpp.common.exceptions.GFDDPPException e) {
@@ -71,10 +71,12 @@ namespace be.business.connector.gfddpp.tipsystem.threading {
 						LOG.error("Exception occured in KGSSTHREAD:", e);
 					}
 				}
-				// Set even after a failure, so the entry ends with a null product and no encrypted
-				// content; the sealed data is not kept.
-				medicationHistoryType.setProduct(product);
-				medicationHistoryType.setEncryptedContent(null);
+				// Replaced only once the product is unsealed; after a failure the entry keeps its
+				// encrypted content.
+				if (product != null) {
+					medicationHistoryType.setProduct(product);
+					medicationHistoryType.setEncryptedContent(null);
+				}
 			}
 			// Released whether or not decryption worked, so the waiting caller can count
 			// completions.

@@ -466,10 +466,10 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 		[MethodImpl(MethodImplOptions.NoInlining)]
 		private string generateFileName()
 		{
-			// The counter breaks ties between two saves in the same millisecond, giving "..._0"
-			// then "..._1". It restarts at zero on each new instance, and its digits are not
-			// padded, so "_10" sorts before "_9" within one millisecond.
-			return new java.lang.StringBuilder().append(dateFormat.format(new Date())).append(FILE_NAME_SEPARATOR).append(this.fileCounter++).toString();
+			// The counter breaks ties between two saves in the same millisecond, giving
+			// "..._0000000000" then "..._0000000001". It restarts at zero on each new instance,
+			// and is padded to ten digits, so name order stays save order past "_9".
+			return new java.lang.StringBuilder().append(dateFormat.format(new Date())).append(FILE_NAME_SEPARATOR).append((this.fileCounter++).ToString("D10")).toString();
 		}
 
 		[ThrowsAttribute(new string[]
@@ -915,8 +915,8 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			catch (IOException ex)
 			{
 				LOG.error("unable to copy unencrypted file", ex);
+				return false;
 			}
-			// True is returned even when the move failed and only the error was logged.
 			return true;
 		}
 

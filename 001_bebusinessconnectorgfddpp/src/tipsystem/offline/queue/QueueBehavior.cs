@@ -281,14 +281,16 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 		{
 			if(simpleResponseType != null)
 			{
-				LOG.info("The response code: " + ((ResponseType) simpleResponseType).getStatus().getCode() + " is returned from TIP System.");
+				// A response without a status has no code, and is handled as a failure below.
+				string code = ((ResponseType) simpleResponseType).getStatus() != null ? ((ResponseType) simpleResponseType).getStatus().getCode() : null;
+				LOG.info("The response code: " + code + " is returned from TIP System.");
 				// Only TIP_200 counts as success and removes the message for good.
-				if(((ResponseType) simpleResponseType).getStatus().getCode().Equals(SUCCESS))
+				if(StringUtils.equals(code, SUCCESS))
 				{
 					messageQueue.remove();
 					LOG.info("Send to tip success, Removed from local queue " + ehealthMessage.getdGuidSGuid() + " for operation " + ehealthMessage.getMethodName());
 				}
-				else if(StringUtils.equals(((ResponseType) simpleResponseType).getStatus().getCode(), TIP_201))
+				else if(StringUtils.equals(code, TIP_201))
 				{
 					// TIP_201 moves the message from the head to the tail of the queue so it is
 					// sent again later.
@@ -746,20 +748,20 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 						}
 						string tipId;
 						// The default TIP id is applied only when routing parameters exist and the
-						// id is empty. Line 699 reads the routing parameters whatever the result
-						// of this check.
+						// id is empty. Without routing parameters there is no TIP id, and the
+						// validation below refuses the message.
 						if(sealedMessageRequestType.getRoutingParameters() != null && isTipIDEmpty(sealedMessageRequestType))
 						{
 							sealedMessageRequestType.getRoutingParameters().setTIPId(propertyHandler.getProperty("default.tip.id"));
 						}
-						tipId = sealedMessageRequestType.getRoutingParameters().getTIPId();
+						tipId = sealedMessageRequestType.getRoutingParameters() != null ? sealedMessageRequestType.getRoutingParameters().getTIPId() : null;
 						try
 						{
-							ValidationUtils.validateExistingTipId(sealedMessageRequestType.getRoutingParameters().getTIPId(), propertyHandler);
+							ValidationUtils.validateExistingTipId(tipId, propertyHandler);
 						}
 						catch(IntegrationModuleException)
 						{
-							LOG.info("TIP ID validation exception :" + sealedMessageRequestType.getRoutingParameters().getTIPId() + " invalid");
+							LOG.info("TIP ID validation exception :" + tipId + " invalid");
 							offlineQueueHelper.setMoveToInvalid(true);
 							// An unknown TIP id also produces a status message, so the failure is
 							// reported as well as the message being moved to the invalid folder.
@@ -776,8 +778,9 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 							LOG.info("====================Couldn't retrieve ETK==============================");
 							// Key or sealing failures stop the whole run rather than moving the
 							// message. The message is neither removed nor moved, and later
-							// messages would need the same key.
+							// messages would need the same key; it is unlocked for the next run.
 							offlineQueueHelper.setStopOfflineQueue(true);
+							queue.unlockFirstFile();
 							throw;
 						}
 						byte[] singleMessageBytes = sealedMessageRequestType.getSingleMessageSealed();
@@ -792,6 +795,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 						{
 							LOG.info("Can not seal the request for the tip for the following dispensation: " + messageToSend.getdGuidSGuid());
 							offlineQueueHelper.setStopOfflineQueue(true);
+							queue.unlockFirstFile();
 							throw new IntegrationModuleException(I18nHelper.getLabel("error.data.seal"));
 						}
 						sealedMessageRequestType.setSingleMessageSealed(sealedSingleMessageBytes);
@@ -815,35 +819,36 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 						}
 						catch(SystemError_Exception e)
 						{
-							// Codes listed in retransmissionErrors leave the file as it is and do
-							// not double the back-off. Every other fault code doubles the delay
-							// and unlocks the file. No flag is set on either path, so nothing is
-							// removed from the queue here.
+							// Codes listed in retransmissionErrors double the back-off and unlock
+							// the file, so the message is sent again. Every other fault code
+							// removes the message and turns the fault into a status message.
 							if (e.getFaultInfo() != null && retransmissionErrors.Contains(((ErrorType) e.getFaultInfo()).getCode()))
 							{
 								LOG.info("Send to tip failed with  error: " + ((ErrorType) e.getFaultInfo()).getCode() + ". File not removed from queue. Will try to send the message again the next time");
+								sendRetryCount *= 2;
+								queue.unlockFirstFile();
 							}
 							else
 							{
 								LOG.info("Send to tip failed, invalid request, Removed from local queue " + messageToSend.getdGuidSGuid());
-								sendRetryCount *= 2;
-								queue.unlockFirstFile();
+								offlineQueueHelper.removeAndCreateStatusMessage();
 							}
 							throw new IntegrationModuleException(e.getMessage());
 						}
 						catch(SOAPFaultException e)
 						{
 							// The SOAP fault message text is compared with the same retransmission
-							// codes as the fault code above.
+							// codes as the fault code above, with the same outcomes.
 							if (retransmissionErrors.Contains(e.getMessage()))
 							{
 								LOG.info("Send to tip failed but was error: " + e.getMessage() + ". File not removed from queue. Will try to send the message again the next time");
+								queue.unlockFirstFile();
+								sendRetryCount *= 2;
 							}
 							else
 							{
 								LOG.info("Send to tip failed, invalid request, Removed from local queue " + messageToSend.getdGuidSGuid());
-								queue.unlockFirstFile();
-								sendRetryCount *= 2;
+								offlineQueueHelper.removeAndCreateStatusMessage();
 							}
 							throw new IntegrationModuleException(e.getMessage());
 						}

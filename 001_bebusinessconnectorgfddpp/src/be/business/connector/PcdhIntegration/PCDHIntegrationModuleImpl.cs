@@ -118,7 +118,7 @@ namespace be.business.connector.PcdhIntegration
                     {
                         LocalisedString msg = (LocalisedString)iterator.next();
                         LOG.debug(new StringBuilder().append(
-                            "******************** STATUS MESSAGE: ").append((object)null).append(
+                            "******************** STATUS MESSAGE: ").append(msg.getValue()).append(
                             " **********************")
                             .ToString());
                         string value = ((Enum)msg.getLang()).toString();
@@ -134,6 +134,8 @@ namespace be.business.connector.PcdhIntegration
                             throw new IntegrationModuleException(text);
                         }
                     }
+                    // No message in the user's language: the failure is still reported, by its code.
+                    throw new IntegrationModuleException(new StringBuilder().append("[").append(status.getCode()).append("]").ToString());
                 }
                 LOG.debug(new StringBuilder().append(
                     "******************** STATUS CODE ").append(status.getCode()).append(
@@ -171,6 +173,7 @@ namespace be.business.connector.PcdhIntegration
             int permits = Math.min(threadLimit, uniqueEncryptionKeys.size());
             Semaphore semaphore = new Semaphore(permits, true);
             int errorOccurred = 0;
+            ArrayList kgssThreads = new ArrayList();
             Iterator iterator = uniqueEncryptionKeys.iterator();
             while (iterator.hasNext())
             {
@@ -186,14 +189,20 @@ namespace be.business.connector.PcdhIntegration
                     SystemETK.getEncoded(), this);
                 semaphore.acquireUninterruptibly();
                 kGSSThread.start();
-                if (kGSSThread.isErrorOccured())
-                {
-                    errorOccurred = 1;
-                }
+                kgssThreads.add(kGSSThread);
             }
             try
             {
                 semaphore.acquireUninterruptibly(permits);
+                // Read once every thread has released its permit, so each fetch has ended.
+                iterator = kgssThreads.iterator();
+                while (iterator.hasNext())
+                {
+                    if (((KGSSThread)iterator.next()).isErrorOccured())
+                    {
+                        errorOccurred = 1;
+                    }
+                }
                 if (errorOccurred != 0)
                 {
                     string label = I18nHelper.getLabel("error.validation.kgss.encryption.keys.not.equal");
@@ -783,8 +792,8 @@ namespace be.business.connector.PcdhIntegration
                         LOG.debug(
                             new StringBuilder().append(
                                     "****************** GETDATA - LOCAL DATA: ")
-                                .append(Arrays.toString(localData))
-                                .append(" *****************").ToString());
+                                .append(localData.Length)
+                                .append(" bytes *****************").ToString());
                         singleMessage = ConsolidateUtils.createConsolidatedGetDataResponse(unsealedMessage, localData, patientId);
                     }
                     else
@@ -793,9 +802,9 @@ namespace be.business.connector.PcdhIntegration
                             "****************** GETDATA - NO LOCAL DATA: *****************");
                         LOG.debug(
                             new StringBuilder().append(
-                                    "****************** GETDATA - RETURN STRING REPRESENTATION OF RESPONSE BEFORE UNSEALING PRODUCTS: ")
-                                .append(String.newhelper(unsealedMessage))
-                                .append(" *****************").ToString());
+                                    "****************** GETDATA - RESPONSE BEFORE UNSEALING PRODUCTS: ")
+                                .append(unsealedMessage.Length)
+                                .append(" bytes *****************").ToString());
                         singleMessage =
                             (SingleMessage)objectImpl.getJaxContextCentralizer().toObject(
                                 ClassLiteral<SingleMessage>.Value, unsealedMessage);

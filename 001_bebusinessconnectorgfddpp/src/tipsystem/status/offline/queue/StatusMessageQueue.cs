@@ -148,10 +148,9 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 			byte[] array;
 			try
 			{
-				// The message is marshalled to XML and then converted with the platform default
-				// charset. unseal converts back with an explicit UTF-8, so the two match only
-				// where the default charset is UTF-8.
-				array = global::java.lang.String.instancehelper_getBytes(this.jaxContext.toXml(ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType>.Value, statusMessage));
+				// The message is marshalled to XML and then converted as UTF-8, the charset that
+				// unseal converts back with.
+				array = global::java.lang.String.instancehelper_getBytes(this.jaxContext.toXml(ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType>.Value, statusMessage), "UTF-8");
 			}
 			catch (global::be.cyrevia.gfddpp.common.exceptions.GFDDPPException exception)
 			{
@@ -170,12 +169,14 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 				LOG.info(exception2.getLocalizedMessage());
 				return false;
 			}
+			global::java.io.FileOutputStream fileOutputStream = null;
+			global::java.io.ObjectOutputStream objectOutputStream = null;
 			try
 			{
 				// Each message gets its own file named by generateFileName. That name alone
 				// determines the message's position in the queue.
-				global::java.io.FileOutputStream fileOutputStream = new global::java.io.FileOutputStream(getStatusMessageQueuePath() + global::java.io.File.separator + generateFileName());
-				global::java.io.ObjectOutputStream objectOutputStream = new global::java.io.ObjectOutputStream(fileOutputStream);
+				fileOutputStream = new global::java.io.FileOutputStream(getStatusMessageQueuePath() + global::java.io.File.separator + generateFileName());
+				objectOutputStream = new global::java.io.ObjectOutputStream(fileOutputStream);
 				// The file holds the encrypted bytes as one serialized byte array. load reads it
 				// back with a stream that accepts nothing but a byte array.
 				objectOutputStream.writeObject(array2);
@@ -187,6 +188,25 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 			{
 				global::java.lang.Throwable.instancehelper_printStackTrace(ex);
 				return false;
+			}
+			finally
+			{
+				// Closed on the error path too; closing a closed stream does nothing.
+				try
+				{
+					if (objectOutputStream != null)
+					{
+						objectOutputStream.close();
+					}
+					if (fileOutputStream != null)
+					{
+						fileOutputStream.close();
+					}
+				}
+				catch (global::java.io.IOException ex)
+				{
+					global::java.lang.Throwable.instancehelper_printStackTrace(ex);
+				}
 			}
 			return true;
 		}
@@ -284,10 +304,12 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 		[global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.NoInlining)]
 		private global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType load(global::java.io.File fileToGet)
 		{
+			global::java.io.FileInputStream fileInputStream = null;
+			global::java.io.ObjectInputStream objectInputStream = null;
 			try
 			{
-				global::java.io.FileInputStream fileInputStream = new global::java.io.FileInputStream(fileToGet);
-				global::java.io.ObjectInputStream objectInputStream = new global::be.business.connector.gfddpp.tipsystem.status.offline.queue.StatusMessageQueue.ByteArrayObjectInputStream(fileInputStream);
+				fileInputStream = new global::java.io.FileInputStream(fileToGet);
+				objectInputStream = new global::be.business.connector.gfddpp.tipsystem.status.offline.queue.StatusMessageQueue.ByteArrayObjectInputStream(fileInputStream);
 				byte[] array;
 				try
 				{
@@ -341,6 +363,12 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 			{
 				global::java.lang.Throwable.instancehelper_printStackTrace(ex6);
 				return null;
+			}
+			finally
+			{
+				// Closed on every path, also when the stream header cannot be read.
+				global::org.apache.commons.io.IOUtils.closeQuietly(objectInputStream);
+				global::org.apache.commons.io.IOUtils.closeQuietly(fileInputStream);
 			}
 		}
 		
@@ -743,13 +771,14 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 		[global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.NoInlining), LineNumberTable(232)]
 		private string generateFileName()
 		{
-			// Name layout: a 17-digit timestamp, "_", then the counter. For example, two messages
-			// in one millisecond get the suffixes "_0" and "_1". The "_" literal here matches
-			// FILE_NAME_SEPARATOR.
+			// Name layout: a 17-digit timestamp, "_", then the counter padded to ten digits. For
+			// example, two messages in one millisecond get the suffixes "_0000000000" and
+			// "_0000000001", and name order stays add order past "_9". The "_" literal here
+			// matches FILE_NAME_SEPARATOR.
 			global::java.lang.StringBuilder stringBuilder = new global::java.lang.StringBuilder(StatusMessageQueue.dateFormat.format(new global::java.util.Date())).append("_");
 			int num = this.fileCounter;
 			this.fileCounter = num + 1;
-			return stringBuilder.append(num).toString();
+			return stringBuilder.append(num.ToString("D10")).toString();
 		}
 
 		[LineNumberTable(new byte[]
