@@ -146,8 +146,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			}
 			else
 			{
-				string message = "MESSAGE_QUEUE_FOLDER not found in properties file !";
-				throw new RuntimeException(message);
+				throw new RuntimeException("MESSAGE_QUEUE_FOLDER not found in properties file !");
 			}
 			this.queueFolder = new File(this.getMessageQueuePath());
 			// The same key is used to encrypt on save and decrypt on load, so files are readable
@@ -157,8 +156,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			// cannot be created.
 			if (!this.queueFolder.exists() && !this.queueFolder.mkdirs())
 			{
-				string text = new java.lang.StringBuilder().append("Not able to create folder ").append(this.getMessageQueuePath()).toString();
-				throw new RuntimeException(text);
+				throw new RuntimeException(new java.lang.StringBuilder().append("Not able to create folder ").append(this.getMessageQueuePath()).toString());
 			}
 		}
 
@@ -192,18 +190,18 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			100, 255, 7, 56
 		})]
 		[MethodImpl(MethodImplOptions.NoInlining)]
-		private bool save(Serializable a)
+		private bool save(Serializable item)
 		{
-			object obj = a.ToObject();
-			byte[] serialized = this.serialize(a);
+			object itemObject = item.ToObject();
+			byte[] serialized = this.serialize(item);
 			FileOutputStream fileOutputStream = null;
 			ObjectOutputStream objectOutputStream = null;
-			byte[] array;
+			byte[] sealedBytes;
 			try
 			{
 				// The item is serialized and Base64-encoded first, then encrypted with the public
 				// key; load reverses this as decrypt, UTF-8 bytes, Base64 decode, read object.
-				array = this.seal(serialized);
+				sealedBytes = this.seal(serialized);
 			}
 			catch (IntegrationModuleException ex)
 			{
@@ -217,7 +215,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 				objectOutputStream = new ObjectOutputStream(fileOutputStream);
 				// The encrypted bytes are wrapped as one serialized byte array, so load must read
 				// exactly one object and cast it to byte[].
-				objectOutputStream.writeObject(array);
+				objectOutputStream.writeObject(sealedBytes);
 				// Streams are closed here and again in finally; the second close of an already
 				// closed stream does nothing.
 				objectOutputStream.close();
@@ -244,7 +242,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 				}
 				catch (IOException ex)
 				{
-					LOG.error(new java.lang.StringBuilder().append("Can not save object ").append(java.lang.Object.instancehelper_toString(obj)).toString(), ex);
+					LOG.error(new java.lang.StringBuilder().append("Can not save object ").append(java.lang.Object.instancehelper_toString(itemObject)).toString(), ex);
 				}
 			}
 		}
@@ -313,8 +311,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			{
 				fileInputStream = new FileInputStream(a);
 				objectInputStream = new ObjectInputStream(fileInputStream);
-				byte[] array = (byte[])objectInputStream.readObject();
-				return this.unserialize(this.unseal(array));
+				return this.unserialize(this.unseal((byte[])objectInputStream.readObject()));
 			}
 			catch (FileNotFoundException ex)
 			{
@@ -406,14 +403,14 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 		[SignatureAttribute("(TT;)[B")]
 		public virtual byte[] serialize(Serializable clearObject)
 		{
-			object obj = clearObject.ToObject();
+			object itemObject = clearObject.ToObject();
 			ByteArrayOutputStream byteArrayOutputStream = null;
 			ObjectOutputStream objectOutputStream = null;
 			try
 			{
 				byteArrayOutputStream = new ByteArrayOutputStream();
 				objectOutputStream = new ObjectOutputStream(byteArrayOutputStream);
-				objectOutputStream.writeObject(obj);
+				objectOutputStream.writeObject(itemObject);
 				byte[] buf = byteArrayOutputStream.toByteArray();
 				objectOutputStream.close();
 				byteArrayOutputStream.close();
@@ -443,7 +440,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 				}
 				catch (IOException ex)
 				{
-					LOG.error(new java.lang.StringBuilder().append("error serializing ").append(java.lang.Object.instancehelper_toString(obj)).toString(), ex);
+					LOG.error(new java.lang.StringBuilder().append("error serializing ").append(java.lang.Object.instancehelper_toString(itemObject)).toString(), ex);
 				}
 			}
 		}
@@ -481,14 +478,14 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			161, 82, 147, 127, 2, 129, 134
 		})]
 		[MethodImpl(MethodImplOptions.NoInlining)]
-		private byte[] unseal(byte[] a)
+		private byte[] unseal(byte[] sealedBytes)
 		{
-			string argument = this.encryptionUtils.queueDecrypt(a, this.publicKey);
+			string decrypted = this.encryptionUtils.queueDecrypt(sealedBytes, this.publicKey);
 			try
 			{
 				// UTF-8 is always available in Java, so this catch should not be reached; if it
 				// were, the null would reach unserialize.
-				return java.lang.String.instancehelper_getBytes(argument, "UTF-8");
+				return java.lang.String.instancehelper_getBytes(decrypted, "UTF-8");
 			}
 			catch (UnsupportedEncodingException ex)
 			{
@@ -508,13 +505,12 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 		{
 			try
 			{
-				byte[] array = org.bouncycastle.util.encoders.Base64.decode(serializedObject);
-				ByteArrayInputStream byteArrayInputStream = new ByteArrayInputStream(array);
+				ByteArrayInputStream byteArrayInputStream = new ByteArrayInputStream(org.bouncycastle.util.encoders.Base64.decode(serializedObject));
 				ObjectInputStream objectInputStream = new ObjectInputStream(byteArrayInputStream);
-				object obj = objectInputStream.readObject();
+				object itemObject = objectInputStream.readObject();
 				byteArrayInputStream.close();
 				objectInputStream.close();
-				return Serializable.Cast(obj);
+				return Serializable.Cast(itemObject);
 			}
 			catch (IOException ex)
 			{
@@ -536,28 +532,28 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 		[MethodImpl(MethodImplOptions.NoInlining)]
 		public virtual string getFirstFileName()
 		{
-			string[] array = this.queueFolder.list();
-			switch (array.Length)
+			string[] names = this.queueFolder.list();
+			switch (names.Length)
 			{
 			case 0:
 				return null;
 			case 1:
-				return array[0];
+				return names[0];
 			default:
 			{
-				string text = array[0];
-				for (int i = 1; i < array.Length; i++)
+				string firstName = names[0];
+				for (int i = 1; i < names.Length; i++)
 				{
 					// Plain string comparison picks the oldest item only because names begin with
 					// a fixed-width timestamp; for example "20240101120000000_3" sorts before
 					// "20240101120000001_0". Every file in the folder competes, so a stray file
 					// with a lower name would be read first.
-					if (java.lang.String.instancehelper_compareTo(array[i], text) < 0)
+					if (java.lang.String.instancehelper_compareTo(names[i], firstName) < 0)
 					{
-						text = array[i];
+						firstName = names[i];
 					}
 				}
-				return text;
+				return firstName;
 			}
 			}
 		}
@@ -752,16 +748,16 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 		[SignatureAttribute("(Ljava/util/Collection<+TT;>;)Z")]
 		public virtual bool addAll(Collection c)
 		{
-			bool flag = true;
+			bool allSaved = true;
 			Iterator iterator = c.iterator();
 			while (iterator.hasNext())
 			{
 				Serializable item = Serializable.Cast(iterator.next());
 				// Every item is offered even after a failure; the result is true only if all were
 				// saved.
-				flag &= this.offer(item);
+				allSaved &= this.offer(item);
 			}
-			return flag;
+			return allSaved;
 		}
 
 		[MethodImpl(MethodImplOptions.NoInlining)]
@@ -796,8 +792,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 				// file.
 				if (!a.renameTo(file))
 				{
-					string text = "Rename failed";
-					throw new IOException(text);
+					throw new IOException("Rename failed");
 				}
 				fileInputStream = new FileInputStream(file);
 				objectInputStream = new ObjectInputStream(fileInputStream);
@@ -897,8 +892,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			// plain file passes the check.
 			if (!file.exists() && !file.isDirectory())
 			{
-				string text = new java.lang.StringBuilder().append("Move to folder does not exist ").append(moveToFolderName).toString();
-				throw new RuntimeException(text);
+				throw new RuntimeException(new java.lang.StringBuilder().append("Move to folder does not exist ").append(moveToFolderName).toString());
 			}
 			File firstFile = this.getFirstFile();
 			string name = firstFile.getName();
