@@ -101,8 +101,7 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 					// are rethrown unchanged.
 					throw;
 				}
-				string text = global::be.business.connector.core.utils.I18nHelper.getLabel("error.creation.statusMessageQueue");
-				throw new global::be.business.connector.core.exceptions.IntegrationModuleException(text, exception);
+				throw new global::be.business.connector.core.exceptions.IntegrationModuleException(global::be.business.connector.core.utils.I18nHelper.getLabel("error.creation.statusMessageQueue"), exception);
 			}
 		}
 		
@@ -128,8 +127,7 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 		{
 			// An empty queue yields null here, while remove() throws NoSuchElementException in the
 			// same case.
-			bool flag = !isEmpty();
-			if (flag)
+			if (!isEmpty())
 			{
 				return remove();
 			}
@@ -145,12 +143,12 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 		[global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.NoInlining)]
 		public virtual bool add(global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType statusMessage)
 		{
-			byte[] array;
+			byte[] xmlBytes;
 			try
 			{
 				// The message is marshalled to XML and then converted as UTF-8, the charset that
 				// unseal converts back with.
-				array = global::java.lang.String.instancehelper_getBytes(this.jaxContext.toXml(ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType>.Value, statusMessage), "UTF-8");
+				xmlBytes = global::java.lang.String.instancehelper_getBytes(this.jaxContext.toXml(ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType>.Value, statusMessage), "UTF-8");
 			}
 			catch (global::be.cyrevia.gfddpp.common.exceptions.GFDDPPException exception)
 			{
@@ -159,14 +157,14 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 				LOG.info(global::java.lang.Throwable.instancehelper_getLocalizedMessage(exception));
 				return false;
 			}
-			byte[] array2;
+			byte[] sealedBytes;
 			try
 			{
-				array2 = seal(array);
+				sealedBytes = seal(xmlBytes);
 			}
-			catch (global::be.business.connector.core.exceptions.IntegrationModuleException exception2)
+			catch (global::be.business.connector.core.exceptions.IntegrationModuleException exception)
 			{
-				LOG.info(exception2.getLocalizedMessage());
+				LOG.info(exception.getLocalizedMessage());
 				return false;
 			}
 			global::java.io.FileOutputStream fileOutputStream = null;
@@ -179,7 +177,7 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 				objectOutputStream = new global::java.io.ObjectOutputStream(fileOutputStream);
 				// The file holds the encrypted bytes as one serialized byte array. load reads it
 				// back with a stream that accepts nothing but a byte array.
-				objectOutputStream.writeObject(array2);
+				objectOutputStream.writeObject(sealedBytes);
 				objectOutputStream.flush();
 				objectOutputStream.close();
 				fileOutputStream.close();
@@ -228,22 +226,18 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 			}
 			else
 			{
-				string message = "MESSAGE_QUEUE_FOLDER not found in properties file !";
-				throw new global::java.lang.RuntimeException(message);
+				throw new global::java.lang.RuntimeException("MESSAGE_QUEUE_FOLDER not found in properties file !");
 			}
 			this.queueFolder = new global::java.io.File(getStatusMessageQueuePath());
 			// The same public key is used for both encryption in seal and decryption in unseal.
 			this.publicKey = this.encryptionUtils.getPublicKey();
-			bool flag = this.queueFolder.exists();
-			if (!flag)
+			if (!this.queueFolder.exists())
 			{
 				// mkdirs also creates missing parent folders. A false result here aborts
 				// construction.
-				bool flag2 = this.queueFolder.mkdirs();
-				if (!flag2)
+				if (!this.queueFolder.mkdirs())
 				{
-					string message2 = "Not able to create folder " + getStatusMessageQueuePath();
-					throw new global::java.lang.RuntimeException(message2);
+					throw new global::java.lang.RuntimeException("Not able to create folder " + getStatusMessageQueuePath());
 				}
 			}
 		}
@@ -268,28 +262,28 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 		private global::java.io.File getFirst()
 		{
 			global::be.business.connector.gfddpp.tipsystem.status.offline.queue.StatusMessageQueue.FirstFileFilter filter = new global::be.business.connector.gfddpp.tipsystem.status.offline.queue.StatusMessageQueue.FirstFileFilter(this);
-			global::java.io.File[] array = queueFolder.listFiles(filter);
+			global::java.io.File[] files = queueFolder.listFiles(filter);
 			// Returns null only when there are no non-directory files. The caller checks isEmpty
 			// first, but a file removed in between still makes this null.
-			switch (array.Length)
+			switch (files.Length)
 			{
 			case 0:
 				return null;
 			case 1:
-				return array[0];
+				return files[0];
 			default:
-				global::java.io.File file = array[0];
-				for (int i = 1; i < array.Length; i++)
+				global::java.io.File firstFile = files[0];
+				for (int i = 1; i < files.Length; i++)
 				{
 					// File.compareTo orders by path name. Because every name begins with a
 					// fixed-width timestamp (year down to millisecond), the smallest name is the
 					// oldest message.
-					if (array[i].compareTo(file) < 0)
+					if (files[i].compareTo(firstFile) < 0)
 					{
-						file = array[i];
+						firstFile = files[i];
 					}
 				}
-				return file;
+				return firstFile;
 			}
 		}
 		
@@ -310,13 +304,13 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 			{
 				fileInputStream = new global::java.io.FileInputStream(fileToGet);
 				objectInputStream = new global::be.business.connector.gfddpp.tipsystem.status.offline.queue.StatusMessageQueue.ByteArrayObjectInputStream(fileInputStream);
-				byte[] array;
+				byte[] sealedBytes;
 				try
 				{
 					// The custom stream rejects any class other than a byte array. The resulting
 					// InvalidClassException is an IOException, so such a file also ends in the
 					// delete branch below.
-					array = (byte[])objectInputStream.readObject();
+					sealedBytes = (byte[])objectInputStream.readObject();
 				}
 				catch (global::java.io.IOException ex)
 				{
@@ -331,37 +325,35 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 				}
 				objectInputStream.close();
 				fileInputStream.close();
-				// The decrypted bytes are XML, despite the variable name, and are unmarshalled
-				// into the message type.
-				byte[] cipherTxt = unseal(array);
-				return (global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType)jaxContext.toObject(ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType>.Value, cipherTxt);
+				// The decrypted bytes are XML and are unmarshalled into the message type.
+				return (global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType)jaxContext.toObject(ikvm.@internal.ClassLiteral<global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType>.Value, unseal(sealedBytes));
 			}
-			catch (global::java.io.FileNotFoundException ex2)
+			catch (global::java.io.FileNotFoundException ex)
 			{
-				global::java.lang.Throwable.instancehelper_printStackTrace(ex2);
+				global::java.lang.Throwable.instancehelper_printStackTrace(ex);
 				// The outer failure paths return null without deleting the file. remove() still
 				// deletes it afterwards; peek() leaves it in place.
 				return null;
 			}
-			catch (global::java.io.IOException ex3)
+			catch (global::java.io.IOException ex)
 			{
-				global::java.lang.Throwable.instancehelper_printStackTrace(ex3);
-				LOG.error("IOException: the file:" + fileToGet.getName() + "will be deleted\n" + global::java.lang.Throwable.instancehelper_getMessage(ex3));
+				global::java.lang.Throwable.instancehelper_printStackTrace(ex);
+				LOG.error("IOException: the file:" + fileToGet.getName() + "will be deleted\n" + global::java.lang.Throwable.instancehelper_getMessage(ex));
 				return null;
 			}
-			catch (global::java.lang.ClassNotFoundException ex4)
+			catch (global::java.lang.ClassNotFoundException ex)
 			{
-				global::java.lang.Throwable.instancehelper_printStackTrace(ex4);
+				global::java.lang.Throwable.instancehelper_printStackTrace(ex);
 				return null;
 			}
-			catch (global::be.business.connector.core.exceptions.IntegrationModuleException ex5)
+			catch (global::be.business.connector.core.exceptions.IntegrationModuleException ex)
 			{
-				global::java.lang.Throwable.instancehelper_printStackTrace(ex5);
+				global::java.lang.Throwable.instancehelper_printStackTrace(ex);
 				return null;
 			}
-			catch (global::be.cyrevia.gfddpp.common.exceptions.GFDDPPException ex6)
+			catch (global::be.cyrevia.gfddpp.common.exceptions.GFDDPPException ex)
 			{
-				global::java.lang.Throwable.instancehelper_printStackTrace(ex6);
+				global::java.lang.Throwable.instancehelper_printStackTrace(ex);
 				return null;
 			}
 			finally
@@ -379,18 +371,16 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 		[global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.NoInlining)]
 		public virtual global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType remove()
 		{
-			bool flag = !isEmpty();
-			if (flag)
+			if (!isEmpty())
 			{
 				global::java.io.File first = getFirst();
 				// load may return null for a broken file. The file is deleted anyway, so remove()
 				// can return null while the queue still shrinks.
 				global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType statusMessageType = load(first);
-				bool flag2 = first.delete();
+				bool deleted = first.delete();
 				// The delete result is checked only when Java assertions are enabled. Otherwise a
 				// failed delete goes unnoticed and the same file stays at the head.
-				bool flag3 = !StatusMessageQueue.AssertionsDisabled && !flag2;
-				if (flag3)
+				if (!StatusMessageQueue.AssertionsDisabled && !deleted)
 				{
 					throw new global::java.lang.AssertionError();
 				}
@@ -420,8 +410,7 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 			catch (global::java.io.UnsupportedEncodingException ex)
 			{
 				LOG.error("UnsupportedEncodingException in unseal method", ex);
-				string message = "UnsupportedEncodingException in unseal method";
-				throw new global::be.cyrevia.gfddpp.common.exceptions.GFDDPPException(message);
+				throw new global::be.cyrevia.gfddpp.common.exceptions.GFDDPPException("UnsupportedEncodingException in unseal method");
 			}
 		}
 		
@@ -438,8 +427,7 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 		[global::System.Runtime.CompilerServices.MethodImpl(MethodImplOptions.NoInlining)]
 		public virtual global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType peek()
 		{
-			bool flag = !isEmpty();
-			if (flag)
+			if (!isEmpty())
 			{
 				// Reads the head without deleting it. A broken head file is deleted by load's
 				// read-failure branch even here.
@@ -561,8 +549,7 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 			public virtual bool accept(global::java.io.File pathname)
 			{
 				// Directories are skipped so they are not mistaken for queued messages.
-				bool flag = pathname.isDirectory();
-				return !flag;
+				return !pathname.isDirectory();
 			}
 			
 
@@ -590,8 +577,7 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 			public virtual bool accept(global::java.io.File pathname)
 			{
 				// Same rule as NonDirectoryFilter: only plain files are candidates for the head.
-				bool flag = pathname.isDirectory();
-				return !flag;
+				return !pathname.isDirectory();
 			}
 			
 
@@ -673,14 +659,14 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 		{
 			// Every element is offered even after one fails. The result is true only if all offers
 			// succeeded, and an empty collection gives true.
-			int num = 1;
+			bool allOffered = true;
 			global::java.util.Iterator iterator = c.iterator();
 			while (iterator.hasNext())
 			{
 				global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType element = (global::be.cyrevia.standards.smoa.schema.model.v1.StatusMessageType)iterator.next();
-				num &= (this.offer(element) ? 1 : 0);
+				allOffered &= this.offer(element);
 			}
-			return num != 0;
+			return allOffered;
 		}
 		[global::IKVM.Attributes.Signature("(Ljava/util/Collection<*>;)Z")]
 		[LineNumberTable(145)]
@@ -732,8 +718,7 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 				global::java.lang.Throwable.instancehelper_printStackTrace(ex);
 				return null;
 			}
-			byte[] result = byteArrayOutputStream.toByteArray();
-			return result;
+			return byteArrayOutputStream.toByteArray();
 		}
 
 		[LineNumberTable(190)]
@@ -752,8 +737,7 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 		{
 			// Content is encrypted with the public key loaded at initialization. Failures surface
 			// as IntegrationModuleException, which add turns into false.
-			byte[] result = encryptionUtils.queueEncrypt(content, publicKey);
-			return result;
+			return encryptionUtils.queueEncrypt(content, publicKey);
 		}
 
 		[LineNumberTable(new byte[]
@@ -773,12 +757,8 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 		{
 			// Name layout: a 17-digit timestamp, "_", then the counter padded to ten digits. For
 			// example, two messages in one millisecond get the suffixes "_0000000000" and
-			// "_0000000001", and name order stays add order past "_9". The "_" literal here
-			// matches FILE_NAME_SEPARATOR.
-			global::java.lang.StringBuilder stringBuilder = new global::java.lang.StringBuilder(StatusMessageQueue.dateFormat.format(new global::java.util.Date())).append("_");
-			int num = this.fileCounter;
-			this.fileCounter = num + 1;
-			return stringBuilder.append(num.ToString("D10")).toString();
+			// "_0000000001", and name order stays add order past "_9".
+			return new global::java.lang.StringBuilder(StatusMessageQueue.dateFormat.format(new global::java.util.Date())).append(FILE_NAME_SEPARATOR).append((this.fileCounter++).ToString("D10")).toString();
 		}
 
 		[LineNumberTable(new byte[]
