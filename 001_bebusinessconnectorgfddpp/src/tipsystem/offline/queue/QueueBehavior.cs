@@ -27,10 +27,8 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 	using JaxContextCentralizer = be.cyrevia.gfddpp.common.utils.JaxContextCentralizer;
 	using GFDDPPException = be.cyrevia.gfddpp.common.exceptions.GFDDPPException;
 	using SealedMessageRequestType = be.ehealth.cyrevia.gfddpp.services.tipsystem.SealedMessageRequestType;
-	using ResponseType = be.ehealth.cyrevia.gfddpp.services.tipsystem.ResponseType;
 	using SimpleResponseType = be.ehealth.cyrevia.gfddpp.services.tipsystem.SimpleResponseType;
 	using SystemError_Exception = be.ehealth.cyrevia.gfddpp.services.tipsystem.SystemError_Exception;
-	using ErrorType = be.ehealth.cyrevia.gfddpp.services.tipsystem.ErrorType;
 	using LocalisedString = be.ehealth.cyrevia.gfddpp.services.tipsystem.LocalisedString;
 	using SealedMessageRequestTypeXml = be.business.connector.gfddpp.domain.SealedMessageRequestTypeXml;
 	using Log = org.apache.log4j.Logger;
@@ -128,8 +126,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			}
 			else
 			{
-				string @string = "UNENCRYPTED_FOLDER not found in properties file !";
-				throw new java.lang.RuntimeException(@string);
+				throw new java.lang.RuntimeException("UNENCRYPTED_FOLDER not found in properties file !");
 			}
 			if(propertyHandler.hasProperty(INVALID_MESSAGES_FOLDER_PROPERTY_NAME))
 			{
@@ -137,20 +134,17 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			}
 			else
 			{
-				string @string = "INVALID FOLDER not found in properties file !";
-				throw new java.lang.RuntimeException(@string);
+				throw new java.lang.RuntimeException("INVALID FOLDER not found in properties file !");
 			}
 			File unencrypted_folder = new File(unencrypted_folder_name);
 			File invalid_folder = new File(invalid_folder_name);
 			if(!unencrypted_folder.exists() && !unencrypted_folder.mkdirs())
 			{
-				string @string = new StringBuilder("Not able to create folder ").Append(unencrypted_folder_name).ToString();
-				throw new java.lang.RuntimeException(@string);
+				throw new java.lang.RuntimeException(new StringBuilder("Not able to create folder ").Append(unencrypted_folder_name).ToString());
 			}
 			if(!invalid_folder.exists() && !invalid_folder.mkdirs())
 			{
-				string @string = new StringBuilder("Not able to create folder ").Append(invalid_folder_name).ToString();
-				throw new java.lang.RuntimeException(@string);
+				throw new java.lang.RuntimeException(new StringBuilder("Not able to create folder ").Append(invalid_folder_name).ToString());
 			}
 		}
 
@@ -252,8 +246,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 				LOG.error("***** No endpoint found in system services configuration for TIP: " + tipId + " - Not going to send message to TIP! ****");
 				offlineQueueHelper.removeAndCreateStatusMessage();
 				offlineQueueHelper.setStopOfflineQueue(true);
-				string exceptionMessage = I18nHelper.getLabel("error.technical.endpoint.not.found");
-				throw new IntegrationModuleException(exceptionMessage);
+				throw new IntegrationModuleException(I18nHelper.getLabel("error.technical.endpoint.not.found"));
 			}
 			LOG.debug("***** Send message to endpoint: " + endpoint + "****");
 			LOG.debug("***** Send message from queue: " + methodName + "****");
@@ -282,7 +275,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			if(simpleResponseType != null)
 			{
 				// A response without a status has no code, and is handled as a failure below.
-				string code = ((ResponseType) simpleResponseType).getStatus() != null ? ((ResponseType) simpleResponseType).getStatus().getCode() : null;
+				string code = simpleResponseType.getStatus() != null ? simpleResponseType.getStatus().getCode() : null;
 				LOG.info("The response code: " + code + " is returned from TIP System.");
 				// Only TIP_200 counts as success and removes the message for good.
 				if(StringUtils.equals(code, SUCCESS))
@@ -548,7 +541,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 				LOG.debug("***** RESPONSE FROM TIP SYSTEM NOT NULL ****");
 				// A response without a status still yields an INFO message, using the empty-status
 				// label.
-				if(((ResponseType)simpleResponseType).getStatus() != null)
+				if(simpleResponseType.getStatus() != null)
 				{
 					LOG.debug("***** STATUS IN RESPONSE NOT NULL ****");
 					fillMessageInformationResponse(messageInformation, MessageType.INFO, simpleResponseType);
@@ -579,7 +572,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 		/// <param name="response"> </param>
 		private void fillMessageInformationResponse(MessageInformation messageInformation, MessageType messageType, SimpleResponseType response)
 		{
-			java.util.Iterator localisedStrings = ((ResponseType)response).getStatus().getMessage().iterator();
+			java.util.Iterator localisedStrings = response.getStatus().getMessage().iterator();
 			while(localisedStrings.hasNext())
 			{
 				LocalisedString localisedString = (LocalisedString) localisedStrings.next();
@@ -601,7 +594,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			gregCalendar.setTimeInMillis(java.lang.System.currentTimeMillis());
 			messageInformation.setDateTime(df.newXMLGregorianCalendar(gregCalendar));
 			messageInformation.setMessageType(messageType);
-			messageInformation.setMessageSubType(((ResponseType)response).getStatus().getCode());
+			messageInformation.setMessageSubType(response.getStatus().getCode());
 		}
 
 		/// <param name="messageInformation"> </param>
@@ -822,9 +815,9 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 							// Codes listed in retransmissionErrors double the back-off and unlock
 							// the file, so the message is sent again. Every other fault code
 							// removes the message and turns the fault into a status message.
-							if (e.getFaultInfo() != null && retransmissionErrors.Contains(((ErrorType) e.getFaultInfo()).getCode()))
+							if (e.getFaultInfo() != null && retransmissionErrors.Contains(e.getFaultInfo().getCode()))
 							{
-								LOG.info("Send to tip failed with  error: " + ((ErrorType) e.getFaultInfo()).getCode() + ". File not removed from queue. Will try to send the message again the next time");
+								LOG.info("Send to tip failed with  error: " + e.getFaultInfo().getCode() + ". File not removed from queue. Will try to send the message again the next time");
 								sendRetryCount *= 2;
 								queue.unlockFirstFile();
 							}
