@@ -93,7 +93,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue {
 		{
 			// Throws if str does not exactly match one of REGISTERDATA, UPDATEDATA or REVOKEDATA;
 			// matching is case-sensitive.
-			return (MethodName)(object)java.lang.Enum.valueOf(ikvm.@internal.ClassLiteral<MethodName>.Value, str);
+			return (MethodName)java.lang.Enum.valueOf(ikvm.@internal.ClassLiteral<MethodName>.Value, str);
 		}
 
 		[Serializable]

@@ -69,8 +69,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			else
 			{
 				QueueControle.LOG.info("Property missinng:MESSAGE_QUEUE_TIMER");
-				string message = "MESSAGE_QUEUE_TIMER not found in properties file !";
-				throw new java.lang.RuntimeException(message);
+				throw new java.lang.RuntimeException("MESSAGE_QUEUE_TIMER not found in properties file !");
 			}
 		}
 		static QueueControle()
