@@ -379,9 +379,9 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 				// null, the returned list is empty and no status message is queued.
 				events = (be.cyrevia.gfddpp.rtrn.registerdata.Events) jaxContextCentralizer.toObject(typeof(be.cyrevia.gfddpp.rtrn.registerdata.Events), Encoding.Default.GetBytes(ehealthMessage.getdGuidSGuid()));
 			}
-			catch(GFDDPPException @as)
+			catch(GFDDPPException ex)
 			{
-				LOG.error("A problem occur while trying to unmarshall DeliveryIds" + @as.Message);
+				LOG.error("A problem occur while trying to unmarshall DeliveryIds" + ex.Message);
 			}
 			IList<StatusMessageType> list = new List<StatusMessageType>();
 			// One status message is made per dispensation, plus one for each archive event type
@@ -403,9 +403,9 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 						string xml = jaxContextCentralizer.toXml(typeof(StatusMessageType), msg);
 						LOG.debug("***** STATUS MESSAGE : " + xml + " ****");
 					}
-					catch(GFDDPPException @as)
+					catch(GFDDPPException ex)
 					{
-						LOG.error("A problem occur while trying to marshal PharmaceuticalCareIds" + @as.Message);
+						LOG.error("A problem occur while trying to marshal PharmaceuticalCareIds" + ex.Message);
 					}
 				}
 			}
@@ -423,9 +423,9 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 					string xml = jaxContextCentralizer.toXml(typeof(StatusMessageType), msg);
 					LOG.debug("***** STATUS MESSAGE : " + xml + " ****");
 				}
-				catch(GFDDPPException @as)
+				catch(GFDDPPException ex)
 				{
-					LOG.error("A problem occur while trying to marshal PharmaceuticalCareIds" + @as.Message);
+					LOG.error("A problem occur while trying to marshal PharmaceuticalCareIds" + ex.Message);
 				}
 			}
 			if(events != null && events.getArchivePrescriptionCommentEventType() != null)
@@ -442,9 +442,9 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 					string xml = jaxContextCentralizer.toXml(typeof(StatusMessageType), msg);
 					LOG.debug("***** STATUS MESSAGE : " + xml + " ****");
 				}
-				catch(GFDDPPException @as)
+				catch(GFDDPPException ex)
 				{
-					LOG.error("A problem occur while trying to marshal PharmaceuticalCareIds" + @as.Message);
+					LOG.error("A problem occur while trying to marshal PharmaceuticalCareIds" + ex.Message);
 				}
 			}
 			return list;
