@@ -10,18 +10,17 @@ namespace be.business.connector.PcdhIntegration
 	{
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
 		[global::IKVM.Attributes.LineNumberTable(1)]
-		public MedicationSchemeTimestampsClosure(object[] objarr) : base(objarr)
+		public MedicationSchemeTimestampsClosure(object[] state) : base(state)
 		{
 		}
 		
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
 		[global::IKVM.Attributes.LineNumberTable(1)]
-		public override object run(object[] objarr)
+		public override object run(object[] args)
 		{
-			object[] arguments = this.state;
 			// Index order 0 target, 1 request, 2 join point must match what the woven caller packs
 			// into the state array.
-			return global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl.getMedicationSchemeTimestamps_aroundBody0((global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl)arguments[0], (global::be.business.connector.gfddpp.domain.medicationscheme.protocol.RetrieveTimestampsRequest)arguments[1], (global::org.aspectj.lang.JoinPoint)arguments[2]);
+			return global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl.getMedicationSchemeTimestamps_aroundBody0((global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl)state[0], (global::be.business.connector.gfddpp.domain.medicationscheme.protocol.RetrieveTimestampsRequest)state[1], (global::org.aspectj.lang.JoinPoint)state[2]);
 		}
 	}
 }

@@ -9,16 +9,15 @@ namespace be.business.connector.PcdhIntegration
 	{
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
 		[global::IKVM.Attributes.LineNumberTable(1)]
-		public GetDataClosure(object[] objarr) : base(objarr)
+		public GetDataClosure(object[] state) : base(state)
 		{
 		}
 
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
 		[global::IKVM.Attributes.LineNumberTable(1)]
-		public override object run(object[] objarr)
+		public override object run(object[] args)
 		{
-			object[] arguments = this.state;
-			return global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl.getData_aroundBody6((global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl)arguments[0], (string)arguments[1], (string)arguments[2], (string)arguments[3], (string)arguments[4], global::org.aspectj.runtime.@internal.Conversions.booleanValue(arguments[5]), (byte[])arguments[6], global::org.aspectj.runtime.@internal.Conversions.booleanValue(arguments[7]), (global::be.business.connector.gfddpp.domain.ThreeStateBoolean)arguments[8], (global::org.aspectj.lang.JoinPoint)arguments[9]);
+			return global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl.getData_aroundBody6((global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl)state[0], (string)state[1], (string)state[2], (string)state[3], (string)state[4], global::org.aspectj.runtime.@internal.Conversions.booleanValue(state[5]), (byte[])state[6], global::org.aspectj.runtime.@internal.Conversions.booleanValue(state[7]), (global::be.business.connector.gfddpp.domain.ThreeStateBoolean)state[8], (global::org.aspectj.lang.JoinPoint)state[9]);
 		}
 	}
 
@@ -31,16 +30,15 @@ namespace be.business.connector.PcdhIntegration
 	{
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
 		[global::IKVM.Attributes.LineNumberTable(1)]
-		public GetDataTypesClosure(object[] objarr) : base(objarr)
+		public GetDataTypesClosure(object[] state) : base(state)
 		{
 		}
 
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
 		[global::IKVM.Attributes.LineNumberTable(1)]
-		public override object run(object[] objarr)
+		public override object run(object[] args)
 		{
-			object[] arguments = this.state;
-			return global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl.getDataTypes_aroundBody8((global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl)arguments[0], (string)arguments[1], (string)arguments[2], global::org.aspectj.runtime.@internal.Conversions.booleanValue(arguments[3]), (global::be.business.connector.gfddpp.domain.ThreeStateBoolean)arguments[4], (global::org.aspectj.lang.JoinPoint)arguments[5]);
+			return global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl.getDataTypes_aroundBody8((global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl)state[0], (string)state[1], (string)state[2], global::org.aspectj.runtime.@internal.Conversions.booleanValue(state[3]), (global::be.business.connector.gfddpp.domain.ThreeStateBoolean)state[4], (global::org.aspectj.lang.JoinPoint)state[5]);
 		}
 	}
 
@@ -53,16 +51,15 @@ namespace be.business.connector.PcdhIntegration
 	{
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
 		[global::IKVM.Attributes.LineNumberTable(1)]
-		public GetPharmacyDetailsClosure(object[] objarr) : base(objarr)
+		public GetPharmacyDetailsClosure(object[] state) : base(state)
 		{
 		}
 
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
 		[global::IKVM.Attributes.LineNumberTable(1)]
-		public override object run(object[] objarr)
+		public override object run(object[] args)
 		{
-			object[] arguments = this.state;
-			return global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl.getPharmacyDetails_aroundBody4((global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl)arguments[0], (string)arguments[1], (string)arguments[2], (string)arguments[3], (string)arguments[4], (string)arguments[5], global::org.aspectj.runtime.@internal.Conversions.booleanValue(arguments[6]), (global::be.business.connector.gfddpp.domain.ThreeStateBoolean)arguments[7], (global::org.aspectj.lang.JoinPoint)arguments[8]);
+			return global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl.getPharmacyDetails_aroundBody4((global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl)state[0], (string)state[1], (string)state[2], (string)state[3], (string)state[4], (string)state[5], global::org.aspectj.runtime.@internal.Conversions.booleanValue(state[6]), (global::be.business.connector.gfddpp.domain.ThreeStateBoolean)state[7], (global::org.aspectj.lang.JoinPoint)state[8]);
 		}
 	}
 
@@ -75,16 +72,15 @@ namespace be.business.connector.PcdhIntegration
 	{
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
 		[global::IKVM.Attributes.LineNumberTable(1)]
-		public GetMedicationSchemeEntriesClosure(object[] objarr) : base(objarr)
+		public GetMedicationSchemeEntriesClosure(object[] state) : base(state)
 		{
 		}
 
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
 		[global::IKVM.Attributes.LineNumberTable(1)]
-		public override object run(object[] objarr)
+		public override object run(object[] args)
 		{
-			object[] arguments = this.state;
-			return global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl.getMedicationSchemeEntries_aroundBody2((global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl)arguments[0], (global::be.business.connector.gfddpp.domain.medicationscheme.protocol.FetchDataEntriesRequest)arguments[1], (global::org.aspectj.lang.JoinPoint)arguments[2]);
+			return global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl.getMedicationSchemeEntries_aroundBody2((global::be.business.connector.PcdhIntegration.PCDHIntegrationModuleImpl)state[0], (global::be.business.connector.gfddpp.domain.medicationscheme.protocol.FetchDataEntriesRequest)state[1], (global::org.aspectj.lang.JoinPoint)state[2]);
 		}
 	}
 }
