@@ -62,28 +62,20 @@ namespace be.business.connector.gfddpp.tipsystem.mock
 			string result = null;
 			try
 			{
-				Category log = TIPSystemIntegrationModuleMock.LOG;
-				object p = "******************** Marshal byte[] to SMOAMessagetype  **********************";
-				log.debug(p);
+				LOG.debug("******************** Marshal byte[] to SMOAMessagetype  **********************");
 				string xml = Encoding.UTF8.GetString(singleMessage);
 				// Bytes are decoded as UTF-8 before unmarshalling, so messages in another encoding
 				// will not parse.
 				SingleMessage message = (SingleMessage)this.getJaxContextCentralizer().toObject(ClassLiteral<SingleMessage>.Value, xml);
 				SingleMessageInfo singleMessageInfo = new SingleMessageInfo();
 				singleMessageInfo.initSingleMessageInfo(message);
-				Category log2 = TIPSystemIntegrationModuleMock.LOG;
-				object p2 = "******************** Validate event type **********************";
-				log2.debug(p2);
+				LOG.debug("******************** Validate event type **********************");
 				singleMessageInfo.validateRegisterData();
-				Category log3 = TIPSystemIntegrationModuleMock.LOG;
-				object p3 = "******************** get all ids **********************";
-				log3.debug(p3);
+				LOG.debug("******************** get all ids **********************");
 				// Identifiers are set after validation, so an invalid message never receives them.
 				singleMessageInfo.setGuids();
 				result = singleMessageInfo.getEvents();
-				Category log4 = TIPSystemIntegrationModuleMock.LOG;
-				object p4 = "Data is Registered!";
-				log4.info(p4);
+				LOG.info("Data is Registered!");
 			}
 			catch (Exception ex)
 			{
@@ -98,7 +90,6 @@ namespace be.business.connector.gfddpp.tipsystem.mock
 		/// </summary>
 		protected internal override TIPSystemIntegrationModuleImpl.RegisterEventResponse registerEvent(byte[] singleMessage, string info, string tipId, bool requestPatientSignature, ThreeStateBoolean patientConsent, string procedure, long startTimeStamp)
 		{
-			bool flag = requestPatientSignature;
 			SingleMessageInfo singleMessageInfo = new SingleMessageInfo(singleMessage);
 			if ("registerMedicationSchemeEntries".Equals(procedure))
 			{
@@ -125,27 +116,21 @@ namespace be.business.connector.gfddpp.tipsystem.mock
 					return null;
 				}
 			}
-			return base.registerEvent(singleMessage, info, tipId, flag, patientConsent, procedure, startTimeStamp);
+			return base.registerEvent(singleMessage, info, tipId, requestPatientSignature, patientConsent, procedure, startTimeStamp);
 		}
 
 		public override void revokeData(byte[] singleMessage, string tipId, bool requestPatientSignature, ThreeStateBoolean patientConsent)
 		{
 			try
 			{
-				Category log = TIPSystemIntegrationModuleMock.LOG;
-				object p = "******************** Marshal byte[] to SMOAMessagetype  **********************";
-				log.debug(p);
+				LOG.debug("******************** Marshal byte[] to SMOAMessagetype  **********************");
 				string xml = Encoding.UTF8.GetString(singleMessage);
 				SingleMessage message = (SingleMessage)this.getJaxContextCentralizer().toObject(ClassLiteral<SingleMessage>.Value, xml);
 				SingleMessageInfo singleMessageInfo = new SingleMessageInfo();
 				singleMessageInfo.initSingleMessageInfo(message);
-				Category log2 = TIPSystemIntegrationModuleMock.LOG;
-				object p2 = "******************** Validate event type **********************";
-				log2.debug(p2);
+				LOG.debug("******************** Validate event type **********************");
 				singleMessageInfo.validateRevokeData();
-				Category log3 = TIPSystemIntegrationModuleMock.LOG;
-				object p3 = "Data is Revoked!";
-				log3.info(p3);
+				LOG.info("Data is Revoked!");
 			}
 			catch (Exception ex)
 			{
@@ -162,24 +147,16 @@ namespace be.business.connector.gfddpp.tipsystem.mock
 			string result = null;
 			try
 			{
-				Category log = TIPSystemIntegrationModuleMock.LOG;
-				object p = "******************** Marshal byte[] to SMOAMessagetype  **********************";
-				log.debug(p);
+				LOG.debug("******************** Marshal byte[] to SMOAMessagetype  **********************");
 				string xml = Encoding.UTF8.GetString(singleMessage);
 				SingleMessage message = (SingleMessage)this.getJaxContextCentralizer().toObject(ClassLiteral<SingleMessage>.Value, xml);
 				SingleMessageInfo singleMessageInfo = new SingleMessageInfo();
 				singleMessageInfo.initSingleMessageInfo(message);
-				Category log2 = TIPSystemIntegrationModuleMock.LOG;
-				object p2 = "******************** Validate event type **********************";
-				log2.debug(p2);
+				LOG.debug("******************** Validate event type **********************");
 				singleMessageInfo.validateUpdateData();
-				Category log3 = TIPSystemIntegrationModuleMock.LOG;
-				object p3 = "******************** get all ids **********************";
-				log3.debug(p3);
+				LOG.debug("******************** get all ids **********************");
 				result = singleMessageInfo.getEvents();
-				Category log4 = TIPSystemIntegrationModuleMock.LOG;
-				object p4 = "Data is Updated!";
-				log4.info(p4);
+				LOG.info("Data is Updated!");
 			}
 			catch (Exception ex)
 			{
@@ -195,31 +172,28 @@ namespace be.business.connector.gfddpp.tipsystem.mock
 		public override string getStatusMessages(string sGuid, string dGuid)
 		{
 			be.cyrevia.standards.smoa.schema.v1.ObjectFactory objectFactory = new be.cyrevia.standards.smoa.schema.v1.ObjectFactory();
-			be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory objectFactory2 = new be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory();
+			be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory modelFactory = new be.cyrevia.standards.smoa.schema.model.v1.ObjectFactory();
 			// The identifier factory is created but not used.
 			new be.cyrevia.standards.smoa.schema.id.v1.ObjectFactory();
 			string result;
 			try
 			{
 				DatatypeFactory datatypeFactory = DatatypeFactory.newInstance();
-				Category log = TIPSystemIntegrationModuleMock.LOG;
-				object p = "********************** getStatusMessage - creating Single Message Structure ********************** ";
-				log.debug(p);
+				LOG.debug("********************** getStatusMessage - creating Single Message Structure ********************** ");
 				SingleMessage singleMessage = objectFactory.createSingleMessage();
 				SmoaMessageType smoaMessageType = objectFactory.createSmoaMessageType();
 				string pharmacyId = "62599147";
 				smoaMessageType.setHeader(this.createHeader(pharmacyId, datatypeFactory, objectFactory));
 				EventFolderType eventFolderType = objectFactory.createEventFolderType();
-				EventFolderType.Events value = new EventFolderType.Events();
-				eventFolderType.setEvents(value);
-				EventFolderType.EntitySpace value2 = new EventFolderType.EntitySpace();
-				eventFolderType.setEntitySpace(value2);
+				eventFolderType.setEvents(new EventFolderType.Events());
+				EventFolderType.EntitySpace entitySpace = new EventFolderType.EntitySpace();
+				eventFolderType.setEntitySpace(entitySpace);
 				StatusMessageType statusMessageType = new StatusMessageType();
-				OriginatorType originatorType = objectFactory2.createOriginatorType();
+				OriginatorType originatorType = modelFactory.createOriginatorType();
 				originatorType.setOriginatorId("62599147");
 				originatorType.setServiceType(ServiceType.CM.ToString());
 				statusMessageType.setOriginator(originatorType);
-				MessageInformation messageInformation = objectFactory2.createMessageInformation();
+				MessageInformation messageInformation = modelFactory.createMessageInformation();
 				messageInformation.setMessageSubType("401000");
 				messageInformation.setMessageType(MessageType.ERROR);
 				messageInformation.setMessageDetails("Failed to write to audit log");
@@ -227,14 +201,14 @@ namespace be.business.connector.gfddpp.tipsystem.mock
 				gregorianCalendar.setTimeInMillis(java.lang.System.currentTimeMillis());
 				messageInformation.setDateTime(datatypeFactory.newXMLGregorianCalendar(gregorianCalendar));
 				statusMessageType.setMessageInformation(messageInformation);
-				SubjectReferenceType subjectReferenceType = objectFactory2.createSubjectReferenceType();
+				SubjectReferenceType subjectReferenceType = modelFactory.createSubjectReferenceType();
 				subjectReferenceType.setMessageGUID("12345678-1234-1234-1234-0123456789AB");
 				subjectReferenceType.setDispensationGUID("12345678-1234-1234-1234-0123456789AB");
 				subjectReferenceType.setSessionGUID("12345678-5234-1244-1634-0123467789DB");
 				statusMessageType.setSubjectReference(subjectReferenceType);
 				// The status message is carried in the entity space while the events list stays
 				// empty.
-				value2.getEntity().add(statusMessageType);
+				entitySpace.getEntity().add(statusMessageType);
 				smoaMessageType.setAbstractFolder(objectFactory.createEventFolder(eventFolderType));
 				singleMessage.setUnsigned(smoaMessageType);
 				// Round-trips through the platform default encoding, so characters outside it may
@@ -244,8 +218,7 @@ namespace be.business.connector.gfddpp.tipsystem.mock
 			}
 			catch (DatatypeConfigurationException)
 			{
-				string label = I18nHelper.getLabel("error.technical");
-				throw new IntegrationModuleException(label);
+				throw new IntegrationModuleException(I18nHelper.getLabel("error.technical"));
 			}
 			catch (GFDDPPException ex)
 			{
