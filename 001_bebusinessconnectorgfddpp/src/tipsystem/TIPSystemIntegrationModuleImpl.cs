@@ -174,17 +174,17 @@ namespace be.business.connector.gfddpp.tipsystem
         /// </summary>
         private object profiled(int index, string methodName, Class[] parameterTypes, object[] args, global::System.Func<object[], AroundClosure> closure)
         {
-            JoinPoint jointPoint = Factory.makeJP(staticParts[index], this, this, args);
+            JoinPoint joinPoint = Factory.makeJP(staticParts[index], this, this, args);
             TimingAspect aspect = TimingAspect.aspectOf();
-            object[] array = new object[args.Length + 2];
-            array[0] = this;
-            global::System.Array.Copy(args, 0, array, 1, args.Length);
-            array[args.Length + 1] = jointPoint;
+            object[] state = new object[args.Length + 2];
+            state[0] = this;
+            global::System.Array.Copy(args, 0, state, 1, args.Length);
+            state[args.Length + 1] = joinPoint;
             if (annotations[index] == null)
             {
                 annotations[index] = ClassLiteral<TIPSystemIntegrationModuleImpl>.Value.getDeclaredMethod(methodName, parameterTypes, GetCallerId()).getAnnotation(ClassLiteral<Profiled>.Value);
             }
-            return ((AbstractTimingAspect)aspect).doPerfLogging(closure(array).linkClosureAndJoinPoint(69648), (Profiled)annotations[index]);
+            return ((AbstractTimingAspect)aspect).doPerfLogging(closure(state).linkClosureAndJoinPoint(69648), (Profiled)annotations[index]);
         }
 
         /// <summary>
@@ -292,11 +292,11 @@ namespace be.business.connector.gfddpp.tipsystem
             StoreDataEntriesResponse response = new StoreDataEntriesResponse();
             response.setServerMessageID(UUID.randomUUID().toString());
             response.setClientMessageID(request != null ? request.getClientMessageID() : null);
-            List list = GFDDPPValidationUtils.validate(request);
-            if (CollectionUtils.isNotEmpty(list))
+            List errors = GFDDPPValidationUtils.validate(request);
+            if (CollectionUtils.isNotEmpty(errors))
             {
                 Status status = new Status(MSStatusCode.MEDICATION_SCHEME_VALIDATION_ERRORS.getCode(), MSStatusResolver.getStatusMessage(MSStatusCode.MEDICATION_SCHEME_VALIDATION_ERRORS));
-                status.getErrors().addAll(list);
+                status.getErrors().addAll(errors);
                 response.setStatus(status);
                 return response;
             }
@@ -341,13 +341,13 @@ namespace be.business.connector.gfddpp.tipsystem
             }
             else
             {
-                StringBuilder text = new StringBuilder().append("[").append(tipStatus.getCode()).append("]");
+                StringBuilder statusText = new StringBuilder().append("[").append(tipStatus.getCode()).append("]");
                 Iterator messages = tipStatus.getMessage().iterator();
                 while (messages.hasNext())
                 {
-                    text.append(" ").append(((LocalisedString)messages.next()).getValue());
+                    statusText.append(" ").append(((LocalisedString)messages.next()).getValue());
                 }
-                response.setStatus(new Status(MSStatusCode.MEDICATION_SCHEME_TECHNICAL_ERROR.getCode(), text.toString()));
+                response.setStatus(new Status(MSStatusCode.MEDICATION_SCHEME_TECHNICAL_ERROR.getCode(), statusText.toString()));
             }
             return response;
         }
