@@ -82,15 +82,15 @@ namespace be.business.connector.PcdhIntegration
             PropertyHandler propertyHandler = getPropertyHandler();
             if (propertyHandler != null && propertyHandler.hasProperty(THREAD_PROPERTY))
             {
-                int val = propertyHandler.getIntegerProperty(THREAD_PROPERTY).intValue();
-                if (val > MAX_THREAD)
+                int configuredLimit = propertyHandler.getIntegerProperty(THREAD_PROPERTY).intValue();
+                if (configuredLimit > MAX_THREAD)
                 {
                     threadLimit = MAX_THREAD;
                     LOG.debug("The thread.number.limit is higher than what is tolerated, the maximum value will be used instead. The maximum value is :30");
                 }
                 else
                 {
-                    threadLimit = val;
+                    threadLimit = configuredLimit;
                 }
             }
 
@@ -105,8 +105,7 @@ namespace be.business.connector.PcdhIntegration
                 StatusType status = ((ResponseType)response).getStatus();
                 if (status == null)
                 {
-                    string label = I18nHelper.getLabel("error.technical.status.null");
-                    throw new IntegrationModuleException(label);
+                    throw new IntegrationModuleException(I18nHelper.getLabel("error.technical.status.null"));
                 }
 
                 if (!String.instancehelper_equals(status.getCode(), "200") &&
@@ -121,17 +120,16 @@ namespace be.business.connector.PcdhIntegration
                             "******************** STATUS MESSAGE: ").append(msg.getValue()).append(
                             " **********************")
                             .ToString());
-                        string value = ((Enum)msg.getLang()).toString();
+                        string language = ((Enum)msg.getLang()).toString();
                         java.lang.System.@out.println(
                             new StringBuilder().append("Language default :").append(
                                 Locale.getDefault().toString()).ToString());
                         if (String.instancehelper_contains(
                             Locale.getDefault().toString(),
-                            CharSequence.Cast(String.instancehelper_toLowerCase(value))))
+                            CharSequence.Cast(String.instancehelper_toLowerCase(language))))
                         {
-                            string text = new StringBuilder().append("[").append(status.getCode()).append("] ")
-                                .append(msg.getValue()).ToString();
-                            throw new IntegrationModuleException(text);
+                            throw new IntegrationModuleException(new StringBuilder().append("[").append(status.getCode()).append("] ")
+                                .append(msg.getValue()).ToString());
                         }
                     }
                     // No message in the user's language: the failure is still reported, by its code.
@@ -144,8 +142,7 @@ namespace be.business.connector.PcdhIntegration
             }
             else
             {
-                string label = I18nHelper.getLabel("error.technical.response.null");
-                throw new IntegrationModuleException(label);
+                throw new IntegrationModuleException(I18nHelper.getLabel("error.technical.response.null"));
             }
         }
 
@@ -172,7 +169,7 @@ namespace be.business.connector.PcdhIntegration
             LOG.info(String.format("loading [%s] encryption keys to cache.", new object[] { Integer.valueOf(uniqueEncryptionKeys.size()) }));
             int permits = Math.min(threadLimit, uniqueEncryptionKeys.size());
             Semaphore semaphore = new Semaphore(permits, true);
-            int errorOccurred = 0;
+            bool errorOccurred = false;
             ArrayList kgssThreads = new ArrayList();
             Iterator iterator = uniqueEncryptionKeys.iterator();
             while (iterator.hasNext())
@@ -185,11 +182,11 @@ namespace be.business.connector.PcdhIntegration
                 }
 
                 KGSSThread.EnsureKgssLoaded();
-                KGSSThread kGSSThread = new KGSSThread(semaphore, getKgssCache(), keyId,
+                KGSSThread kgssThread = new KGSSThread(semaphore, getKgssCache(), keyId,
                     SystemETK.getEncoded(), this);
                 semaphore.acquireUninterruptibly();
-                kGSSThread.start();
-                kgssThreads.add(kGSSThread);
+                kgssThread.start();
+                kgssThreads.add(kgssThread);
             }
             try
             {
@@ -200,13 +197,12 @@ namespace be.business.connector.PcdhIntegration
                 {
                     if (((KGSSThread)iterator.next()).isErrorOccured())
                     {
-                        errorOccurred = 1;
+                        errorOccurred = true;
                     }
                 }
-                if (errorOccurred != 0)
+                if (errorOccurred)
                 {
-                    string label = I18nHelper.getLabel("error.validation.kgss.encryption.keys.not.equal");
-                    throw new IntegrationModuleException(label);
+                    throw new IntegrationModuleException(I18nHelper.getLabel("error.validation.kgss.encryption.keys.not.equal"));
                 }
             }
             catch (IllegalArgumentException exc)
@@ -497,8 +493,7 @@ namespace be.business.connector.PcdhIntegration
                 if (CollectionUtils.isEmpty(events) || events.size() > 1 ||
                     !(events.get(0) is MedicationSchemeTimestampsResponse))
                 {
-                    string label = I18nHelper.getLabel("error.number.of.timestamp.responses");
-                    throw new IntegrationModuleException(label);
+                    throw new IntegrationModuleException(I18nHelper.getLabel("error.number.of.timestamp.responses"));
                 }
 
                 MedicationSchemeTimestampsResponse medicationSchemeTimestampsResponse =
@@ -508,15 +503,12 @@ namespace be.business.connector.PcdhIntegration
                         ((AbstractMedicationSchemeResponse)medicationSchemeTimestampsResponse)
                             .getClientMessageId(), "")))
                 {
-                    string label = I18nHelper.getLabel("error.clientmessageids.not.equal");
-                    throw new IntegrationModuleException(label);
+                    throw new IntegrationModuleException(I18nHelper.getLabel("error.clientmessageids.not.equal"));
                 }
 
                 LOG.info(
                     "******************** GETTIMESTAMPS - Create response **********************");
-                RetrieveTimestampsResponse result =
-                    MappingUtils.mapMedicationSchemeTimestampsResponse(medicationSchemeTimestampsResponse);
-                return result;
+                return MappingUtils.mapMedicationSchemeTimestampsResponse(medicationSchemeTimestampsResponse);
             }
             catch (global::System.Exception exception)
             {
@@ -588,8 +580,7 @@ namespace be.business.connector.PcdhIntegration
                 if (CollectionUtils.isEmpty(events) || events.size() > 1 ||
                     !(events.get(0) is MedicationSchemeEntriesResponse))
                 {
-                    string label = I18nHelper.getLabel("error.number.of.fetchmedicationentries.responses");
-                    throw new IntegrationModuleException(label);
+                    throw new IntegrationModuleException(I18nHelper.getLabel("error.number.of.fetchmedicationentries.responses"));
                 }
 
                 MedicationSchemeEntriesResponse medicationSchemeEntriesResponse =
@@ -599,21 +590,19 @@ namespace be.business.connector.PcdhIntegration
                         ((AbstractMedicationSchemeResponse)medicationSchemeEntriesResponse)
                             .getClientMessageId(), "")))
                 {
-                    string label = I18nHelper.getLabel("error.clientmessageids.not.equal");
-                    throw new IntegrationModuleException(label);
+                    throw new IntegrationModuleException(I18nHelper.getLabel("error.clientmessageids.not.equal"));
                 }
 
                 if (!String.instancehelper_equals(StringUtils.defaultIfBlank(subjectID, ""),
                     StringUtils.defaultIfBlank(
                         medicationSchemeEntriesResponse.getSubjectId(), "")))
                 {
-                    string label = I18nHelper.getLabel("error.subjectids.not.equal");
-                    throw new IntegrationModuleException(label);
+                    throw new IntegrationModuleException(I18nHelper.getLabel("error.subjectids.not.equal"));
                 }
 
                 LOG.info(
                     "******************** GET_MEDICATIONSCHEME_ENTRIES - load encryption keys **********************");
-                HashSet hashSet = new HashSet();
+                HashSet encryptionKeyIds = new HashSet();
                 if (medicationSchemeEntriesResponse.getMedicationScheme() != null)
                 {
                     Iterator iterator =
@@ -624,21 +613,19 @@ namespace be.business.connector.PcdhIntegration
                         if (((AbstractDataEntry)dataEntryResponse).getEncryptedData() !=
                             null)
                         {
-                            hashSet.add(
+                            encryptionKeyIds.add(
                                 ((AbstractDataEntry)dataEntryResponse).getEncryptedData()
                                     .getEncryptionKeyId());
                         }
                     }
                 }
 
-                objectImpl.loadEncryptionKeysToCache(new ArrayList((Collection)hashSet),
+                objectImpl.loadEncryptionKeysToCache(new ArrayList((Collection)encryptionKeyIds),
                     objectImpl.getSystemETKFromCache());
                 LOG.info(
                     "******************** GET_MEDICATIONSCHEME_ENTRIES - create Response **********************");
-                FetchDataEntriesResponse result =
-                    MappingUtils.mapMedicationSchemeEntriesResponse(medicationSchemeEntriesResponse,
+                return MappingUtils.mapMedicationSchemeEntriesResponse(medicationSchemeEntriesResponse,
                         objectImpl.getKgssCache(), objectImpl.threadLimit);
-                return result;
             }
             catch (global::System.Exception exception)
             {
@@ -815,10 +802,8 @@ namespace be.business.connector.PcdhIntegration
                     LogsSMC.logDguidSguid(consolidatedSingleMessage,
                         LogsSMC.IntermediateMessage.CONSOLIDATED, Object.instancehelper_getClass(objectImpl));
                     objectImpl.convertEncryptedContentToProduct(consolidatedSingleMessage);
-                    string result =
-                        objectImpl.getJaxContextCentralizer().toXml(ClassLiteral<SingleMessage>.Value,
+                    return objectImpl.getJaxContextCentralizer().toXml(ClassLiteral<SingleMessage>.Value,
                             consolidatedSingleMessage.getWrappedMessage());
-                    return result;
                 }
             }
             catch (global::System.Exception exception)
