@@ -441,12 +441,12 @@ namespace be.business.connector.PcdhIntegration
             ApplicationConfig.getInstance().assertValidSession();
             LOG.debug(
                 "******************** GET_MEDICATIONSCHEME_TIMESTAMPS - Validate incoming fields **********************");
-            List list = GFDDPPValidationUtils.validate(request);
-            if (CollectionUtils.isNotEmpty(list))
+            List errors = GFDDPPValidationUtils.validate(request);
+            if (CollectionUtils.isNotEmpty(errors))
             {
                 RetrieveTimestampsResponse retrieveTimestampsResponse = new RetrieveTimestampsResponse();
                 Status status = new Status(MSStatusCode.MEDICATION_SCHEME_VALIDATION_ERRORS.getCode(), MSStatusResolver.getStatusMessage(MSStatusCode.MEDICATION_SCHEME_VALIDATION_ERRORS));
-                status.getErrors().addAll(list);
+                status.getErrors().addAll(errors);
                 retrieveTimestampsResponse.setStatus(status);
                 retrieveTimestampsResponse.setClientMessageID(request != null
                     ? request.getClientMessageID()
@@ -522,12 +522,12 @@ namespace be.business.connector.PcdhIntegration
             ApplicationConfig.getInstance().assertValidSession();
             LOG.debug(
                 "******************** GET_MEDICATIONSCHEME_ENTRIES - Validate incoming fields **********************");
-            List list = GFDDPPValidationUtils.validate(getMedicationEntriesRequest);
-            if (CollectionUtils.isNotEmpty(list))
+            List errors = GFDDPPValidationUtils.validate(getMedicationEntriesRequest);
+            if (CollectionUtils.isNotEmpty(errors))
             {
                 FetchDataEntriesResponse fetchDataEntriesResponse = new FetchDataEntriesResponse();
                 Status status = new Status(MSStatusCode.MEDICATION_SCHEME_VALIDATION_ERRORS.getCode(), MSStatusResolver.getStatusMessage(MSStatusCode.MEDICATION_SCHEME_VALIDATION_ERRORS));
-                status.getErrors().addAll(list);
+                status.getErrors().addAll(errors);
                 fetchDataEntriesResponse.setStatus(status);
                 fetchDataEntriesResponse.setServerMessageID(UUID.randomUUID().toString());
                 fetchDataEntriesResponse.setClientMessageID(getMedicationEntriesRequest != null
