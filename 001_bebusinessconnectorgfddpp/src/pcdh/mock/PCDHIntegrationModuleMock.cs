@@ -87,8 +87,7 @@ namespace be.business.connector.gfddpp.pcdh.mock
 					((global::org.apache.log4j.Category)LOG).error((object)"", (global::System.Exception)ex);
 					// The validation cause is logged, and the caller sees only the localised
 					// label.
-					string label = global::be.business.connector.core.utils.I18nHelper.getLabel("error.xml.invalid.singlemessage");
-					throw new global::be.business.connector.core.exceptions.IntegrationModuleException(label);
+					throw new global::be.business.connector.core.exceptions.IntegrationModuleException(global::be.business.connector.core.utils.I18nHelper.getLabel("error.xml.invalid.singlemessage"));
 				}
 				wrapper = new global::be.cyrevia.gfddpp.common.utils.SingleMessageWrapper(consolidated);
 			}
