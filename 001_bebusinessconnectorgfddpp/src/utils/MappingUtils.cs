@@ -38,18 +38,18 @@ namespace be.business.connector.gfddpp.utils
             while (iterator.hasNext())
             {
                 MedicationSchemeTimestampsResponse.SubjectTimestamp subjectTimestamp = (MedicationSchemeTimestampsResponse.SubjectTimestamp)iterator.next();
-                retrieveTimestampsResponse.getSubjects().add(new SubjectTimestamp(subjectTimestamp.getSubjectId(), (Calendar)subjectTimestamp.getLastUpdated().toGregorianCalendar(), subjectTimestamp.getVersion()));
+                retrieveTimestampsResponse.getSubjects().add(new SubjectTimestamp(subjectTimestamp.getSubjectId(), subjectTimestamp.getLastUpdated().toGregorianCalendar(), subjectTimestamp.getVersion()));
             }
             // Unlike the entries mapping, the message here comes from the resolver for the mapped
             // code, not from the service's own text.
-            MSStatusCode statusCode = mapStatusCode(((AbstractStatus)((AbstractMedicationSchemeResponse)pcdhResponse).getStatus()).getCode());
+            MSStatusCode statusCode = mapStatusCode(pcdhResponse.getStatus().getCode());
             retrieveTimestampsResponse.setStatus(new Status(statusCode.getCode(), MSStatusResolver.getStatusMessage(statusCode)));
-            Iterator iterator1 = ((AbstractMedicationSchemeResponse)pcdhResponse).getStatus().getError().iterator();
-            while (iterator1.hasNext())
+            Iterator errors = pcdhResponse.getStatus().getError().iterator();
+            while (errors.hasNext())
             {
-                Error error = (Error)iterator1.next();
-                MSStatusCode mSStatusCode = mapStatusCode(((AbstractStatus)error).getCode());
-                retrieveTimestampsResponse.getStatus().getErrors().add(new be.business.connector.gfddpp.domain.medicationscheme.Error(mSStatusCode.getCode(), MSStatusResolver.getStatusMessage(mSStatusCode), ((java.lang.Enum)error.getReferenceType()).name(), error.getReference()));
+                Error error = (Error)errors.next();
+                MSStatusCode errorCode = mapStatusCode(error.getCode());
+                retrieveTimestampsResponse.getStatus().getErrors().add(new be.business.connector.gfddpp.domain.medicationscheme.Error(errorCode.getCode(), MSStatusResolver.getStatusMessage(errorCode), error.getReferenceType().name(), error.getReference()));
             }
             return retrieveTimestampsResponse;
         }
@@ -62,23 +62,23 @@ namespace be.business.connector.gfddpp.utils
             Cache kgssCache, int threadLimit)
         {
             FetchDataEntriesResponse fetchDataEntriesResponse = new FetchDataEntriesResponse();
-            fetchDataEntriesResponse.setClientMessageID(((AbstractMedicationSchemeResponse)pcdhResponse).getClientMessageId());
-            fetchDataEntriesResponse.setServerMessageID(((AbstractMedicationSchemeResponse)pcdhResponse).getServerMessageId());
+            fetchDataEntriesResponse.setClientMessageID(pcdhResponse.getClientMessageId());
+            fetchDataEntriesResponse.setServerMessageID(pcdhResponse.getServerMessageId());
             fetchDataEntriesResponse.setSubjectID(pcdhResponse.getSubjectId());
             fetchDataEntriesResponse.setStatus(new Status());
-            fetchDataEntriesResponse.getStatus().setMessage(((AbstractStatus)((AbstractMedicationSchemeResponse)pcdhResponse).getStatus()).getMessage());
-            MSStatusCode mSStatusCode = mapStatusCode(((AbstractStatus)((AbstractMedicationSchemeResponse)pcdhResponse).getStatus()).getCode());
-            fetchDataEntriesResponse.getStatus().setCode(mSStatusCode.getCode());
-            Iterator iterator = ((AbstractMedicationSchemeResponse)pcdhResponse).getStatus().getError().iterator();
-            while (iterator.hasNext())
+            fetchDataEntriesResponse.getStatus().setMessage(pcdhResponse.getStatus().getMessage());
+            MSStatusCode statusCode = mapStatusCode(pcdhResponse.getStatus().getCode());
+            fetchDataEntriesResponse.getStatus().setCode(statusCode.getCode());
+            Iterator errors = pcdhResponse.getStatus().getError().iterator();
+            while (errors.hasNext())
             {
-                Error error = (Error)iterator.next();
-                MSStatusCode mSStatusCode1 = mapStatusCode(((AbstractStatus)error).getCode());
-                fetchDataEntriesResponse.getStatus().getErrors().add(new be.business.connector.gfddpp.domain.medicationscheme.Error(mSStatusCode1.getCode(), MSStatusResolver.getStatusMessage(mSStatusCode1), ((java.lang.Enum)error.getReferenceType()).name(), error.getReference()));
+                Error error = (Error)errors.next();
+                MSStatusCode errorCode = mapStatusCode(error.getCode());
+                fetchDataEntriesResponse.getStatus().getErrors().add(new be.business.connector.gfddpp.domain.medicationscheme.Error(errorCode.getCode(), MSStatusResolver.getStatusMessage(errorCode), error.getReferenceType().name(), error.getReference()));
             }
             // Any status other than success returns only the ids, subject, status and errors.
             // Nodes, version and lastUpdated stay unset, and nothing is decrypted.
-            if (!MSStatusCode.MEDICATION_SCHEME_SUCCESS.equals(mSStatusCode))
+            if (!MSStatusCode.MEDICATION_SCHEME_SUCCESS.equals(statusCode))
             {
                 return fetchDataEntriesResponse;
             }
@@ -87,8 +87,7 @@ namespace be.business.connector.gfddpp.utils
             // rather than as an empty result.
             if (medicationScheme == null)
             {
-                string label = I18nHelper.getLabel("error.no.medication.node");
-                throw new IntegrationModuleException(label);
+                throw new IntegrationModuleException(I18nHelper.getLabel("error.no.medication.node"));
             }
             fetchDataEntriesResponse.setLastUpdated(medicationScheme.getLastUpdated().toGregorianCalendar());
             fetchDataEntriesResponse.setVersion(medicationScheme.getVersion());
@@ -100,36 +99,36 @@ namespace be.business.connector.gfddpp.utils
             if (medicationScheme.getUpdatedBy().getOrganization() != null)
             {
                 var organization = medicationScheme.getUpdatedBy().getOrganization();
-                be.business.connector.gfddpp.domain.medicationscheme.Organization organization1 = new be.business.connector.gfddpp.domain.medicationscheme.Organization();
-                organization1.setName(organization.getName());
-                organization1.setActorIdValue(organization.getOrganizationId());
-                organization1.setActorIdSource(Source.fromValue(((java.lang.Enum)organization.getOrganizationIdType()).name()));
-                organization1.setRole(((java.lang.Enum)organization.getRole()).name());
-                node.getUpdatedBy().setOrganization(organization1);
+                be.business.connector.gfddpp.domain.medicationscheme.Organization updater = new be.business.connector.gfddpp.domain.medicationscheme.Organization();
+                updater.setName(organization.getName());
+                updater.setActorIdValue(organization.getOrganizationId());
+                updater.setActorIdSource(Source.fromValue(organization.getOrganizationIdType().name()));
+                updater.setRole(organization.getRole().name());
+                node.getUpdatedBy().setOrganization(updater);
             }
             if (medicationScheme.getUpdatedBy().getPerson() != null)
             {
                 var person = medicationScheme.getUpdatedBy().getPerson();
-                be.business.connector.gfddpp.domain.medicationscheme.Person person1 = new be.business.connector.gfddpp.domain.medicationscheme.Person();
-                person1.setFirstName(person.getFirstName());
-                person1.setLastName(person.getLastName());
-                Iterator iterator1 = person.getPersonId().iterator();
-                while (iterator1.hasNext())
+                be.business.connector.gfddpp.domain.medicationscheme.Person updater = new be.business.connector.gfddpp.domain.medicationscheme.Person();
+                updater.setFirstName(person.getFirstName());
+                updater.setLastName(person.getLastName());
+                Iterator personIds = person.getPersonId().iterator();
+                while (personIds.hasNext())
                 {
-                    var personIdentifier = (PersonIdentifier)iterator1.next();
+                    var personIdentifier = (PersonIdentifier)personIds.next();
                     // The id types are checked independently. A repeated NIHII or INSS keeps the
                     // last value, and other id types are ignored.
                     if (PersonIdType.NIHII.equals(personIdentifier.getIdType()))
                     {
-                        person1.setNihii(personIdentifier.getIdValue());
+                        updater.setNihii(personIdentifier.getIdValue());
                     }
                     if (PersonIdType.INSS.equals(personIdentifier.getIdType()))
                     {
-                        person1.setSsin(personIdentifier.getIdValue());
+                        updater.setSsin(personIdentifier.getIdValue());
                     }
                 }
-                person1.setRole(((java.lang.Enum)person.getRole()).name());
-                node.getUpdatedBy().setPerson(person1);
+                updater.setRole(person.getRole().name());
+                node.getUpdatedBy().setPerson(updater);
             }
             var paginationInfo = medicationScheme.getPaginationInfo();
             node.setPagination(new be.business.connector.gfddpp.domain.medicationscheme.PaginationInfo());
@@ -139,67 +138,67 @@ namespace be.business.connector.gfddpp.utils
             node.getPagination().setPaginationSize(paginationInfo.getPaginationSize());
             node.getPagination().setPaginationIndex(paginationInfo.getPaginationIndex());
             node.getPagination().setRecordCount(paginationInfo.getRecordCount());
-            var arrayList = new ArrayList();
-            node.setDataEntries(arrayList);
+            var dataEntries = new ArrayList();
+            node.setDataEntries(dataEntries);
             // Decryption runs for all entries before the loop, because each loop step looks up its
             // finished thread in this map by the same DataEntryResponse instance.
-            var map = doDecryptions(medicationScheme.getDataEntry(), kgssCache, threadLimit);
-            Iterator iterator2 = medicationScheme.getDataEntry().iterator();
-            while (iterator2.hasNext())
+            var decryptors = doDecryptions(medicationScheme.getDataEntry(), kgssCache, threadLimit);
+            Iterator dataEntryResponses = medicationScheme.getDataEntry().iterator();
+            while (dataEntryResponses.hasNext())
             {
-                DataEntryResponse dataEntryResponse = (DataEntryResponse)iterator2.next();
+                DataEntryResponse dataEntryResponse = (DataEntryResponse)dataEntryResponses.next();
                 DataEntry dataEntry = new DataEntry();
                 // Every entry carries the scheme-level version of the node it belongs to.
                 dataEntry.setNodeVersion(node.getVersion());
-                dataEntry.setDataEntryURI(DataEntryURI.readURI(pcdhResponse.getSubjectId(), ((AbstractDataEntry)dataEntryResponse).getDataEntryId(), ((AbstractDataEntry)dataEntryResponse).getDataEntryVersion().intValue()).toString());
-                dataEntry.setBusinessData(((GeneralDecryptorThread)map.get(dataEntryResponse)).getDecoded());
+                dataEntry.setDataEntryURI(DataEntryURI.readURI(pcdhResponse.getSubjectId(), dataEntryResponse.getDataEntryId(), dataEntryResponse.getDataEntryVersion().intValue()).toString());
+                dataEntry.setBusinessData(((GeneralDecryptorThread)decryptors.get(dataEntryResponse)).getDecoded());
                 dataEntry.getMetadata().put("sguid", medicationScheme.getSguid());
-                dataEntry.getMetadata().put("dguid", ((AbstractDataEntry)dataEntryResponse).getDguid());
-                dataEntry.getMetadata().put("tguid", ((AbstractDataEntry)dataEntryResponse).getDataEntryId());
-                dataEntry.getMetadata().put("availabilityStatus", (object)((java.lang.Enum)((AbstractDataEntry)dataEntryResponse).getAvailabilityStatus()).name());
-                dataEntry.getMetadata().put("formatCode", (object)((java.lang.Enum)((AbstractDataEntry)dataEntryResponse).getFormatCode()).name());
+                dataEntry.getMetadata().put("dguid", dataEntryResponse.getDguid());
+                dataEntry.getMetadata().put("tguid", dataEntryResponse.getDataEntryId());
+                dataEntry.getMetadata().put("availabilityStatus", dataEntryResponse.getAvailabilityStatus().name());
+                dataEntry.getMetadata().put("formatCode", dataEntryResponse.getFormatCode().name());
                 if (dataEntryResponse.getAuthor() != null)
                 {
                     if (dataEntryResponse.getAuthor().getOrganization() != null)
                     {
-                        Organization organization2 = dataEntryResponse.getAuthor().getOrganization();
+                        Organization organization = dataEntryResponse.getAuthor().getOrganization();
                         // Blank names are left out of the metadata. The organization id, id source
                         // and role are always written.
-                        addIfNotBlank(dataEntry.getMetadata(), "authorName", organization2.getName());
-                        dataEntry.getMetadata().put("authorOrganizationId", organization2.getOrganizationId());
-                        dataEntry.getMetadata().put("authorOrganizationIdSource", (object)((java.lang.Enum)organization2.getOrganizationIdType()).name());
-                        dataEntry.getMetadata().put("authorRole", (object)((java.lang.Enum)organization2.getRole()).name());
+                        addIfNotBlank(dataEntry.getMetadata(), "authorName", organization.getName());
+                        dataEntry.getMetadata().put("authorOrganizationId", organization.getOrganizationId());
+                        dataEntry.getMetadata().put("authorOrganizationIdSource", organization.getOrganizationIdType().name());
+                        dataEntry.getMetadata().put("authorRole", organization.getRole().name());
                     }
                     if (dataEntryResponse.getAuthor().getPerson() != null)
                     {
-                        Person person2 = dataEntryResponse.getAuthor().getPerson();
-                        addIfNotBlank(dataEntry.getMetadata(), "authorFirstName", person2.getFirstName());
-                        addIfNotBlank(dataEntry.getMetadata(), "authorLastName", person2.getLastName());
-                        Iterator iterator3 = person2.getPersonId().iterator();
-                        while (iterator3.hasNext())
+                        Person person = dataEntryResponse.getAuthor().getPerson();
+                        addIfNotBlank(dataEntry.getMetadata(), "authorFirstName", person.getFirstName());
+                        addIfNotBlank(dataEntry.getMetadata(), "authorLastName", person.getLastName());
+                        Iterator personIds = person.getPersonId().iterator();
+                        while (personIds.hasNext())
                         {
-                            PersonIdentifier personIdentifier = (PersonIdentifier)iterator3.next();
+                            PersonIdentifier personIdentifier = (PersonIdentifier)personIds.next();
                             // The key is "author" followed by the id type's string form, for
                             // example "author" plus NIHII. A person with two ids of the same type
                             // keeps only the last one.
-                            dataEntry.getMetadata().put(new StringBuilder().append("author").append((object)personIdentifier.getIdType()).toString(), personIdentifier.getIdValue());
+                            dataEntry.getMetadata().put(new StringBuilder().append("author").append(personIdentifier.getIdType()).toString(), personIdentifier.getIdValue());
                         }
                         // When both an organization and a person are present, the person's role
                         // overwrites authorRole set by the organization branch.
-                        dataEntry.getMetadata().put("authorRole", (object)((java.lang.Enum)person2.getRole()).name());
+                        dataEntry.getMetadata().put("authorRole", person.getRole().name());
                     }
                 }
                 // Free-form metadata is written last, so a key that collides with sguid, dguid,
                 // tguid or an author key replaces the mapped value.
-                if (((AbstractDataEntry)dataEntryResponse).getMetaDataList() != null)
+                if (dataEntryResponse.getMetaDataList() != null)
                 {
-                    var metadata = ((AbstractDataEntry)dataEntryResponse).getMetaDataList().getMetaData();
-                    for (var i1 = 0; i1 < metadata.size(); i1++)
+                    var metadata = dataEntryResponse.getMetaDataList().getMetaData();
+                    for (var i = 0; i < metadata.size(); i++)
                     {
-                        dataEntry.getMetadata().put(((MetaDataType)metadata.get(i1)).getKey(), ((MetaDataType)metadata.get(i1)).getValue());
+                        dataEntry.getMetadata().put(((MetaDataType)metadata.get(i)).getKey(), ((MetaDataType)metadata.get(i)).getValue());
                     }
                 }
-                ((List)arrayList).add(dataEntry);
+                dataEntries.add(dataEntry);
             }
             return fetchDataEntriesResponse;
         }
@@ -219,8 +218,7 @@ namespace be.business.connector.gfddpp.utils
             catch (IllegalArgumentException)
             {
             }
-            string label = I18nHelper.getLabel("error.validation.status.code");
-            throw new IntegrationModuleException(label);
+            throw new IntegrationModuleException(I18nHelper.getLabel("error.validation.status.code"));
         }
 
         /// <summary>
@@ -231,37 +229,36 @@ namespace be.business.connector.gfddpp.utils
         private static Map doDecryptions(List dataEntries, Cache kgssCache, int threadLimit)
         {
             var semaphore = new Semaphore(threadLimit, true);
-            var hashMap = new HashMap();
-            Iterator iterator = ((Collection)dataEntries).iterator();
+            var decryptors = new HashMap();
+            Iterator iterator = dataEntries.iterator();
             while (iterator.hasNext())
             {
                 var dataEntryResponse = (DataEntryResponse)iterator.next();
                 // An entry without encrypted data aborts the whole mapping before any thread
                 // starts, so no decryption work is wasted. The error label carries the entry's
                 // dguid.
-                if (((AbstractDataEntry)dataEntryResponse).getEncryptedData() == null)
+                if (dataEntryResponse.getEncryptedData() == null)
                 {
-                        var label = I18nHelper.getLabel("error.no.business.data", new object[]{
-                            ((AbstractDataEntry)dataEntryResponse).getDguid()
-                        });
-                    throw new IntegrationModuleException(label);
+                    throw new IntegrationModuleException(I18nHelper.getLabel("error.no.business.data", new object[]{
+                            dataEntryResponse.getDguid()
+                        }));
                 }
-                string encryptionKeyId = ((AbstractDataEntry)dataEntryResponse).getEncryptedData().getEncryptionKeyId();
-                var data = ((AbstractDataEntry)dataEntryResponse).getEncryptedData().getData();
+                string encryptionKeyId = dataEntryResponse.getEncryptedData().getEncryptionKeyId();
+                var data = dataEntryResponse.getEncryptedData().getData();
                 var generalDecryptorThread = new GeneralDecryptorThread(semaphore, data, encryptionKeyId, kgssCache);
-                ((Map)hashMap).put(dataEntryResponse, generalDecryptorThread);
+                decryptors.put(dataEntryResponse, generalDecryptorThread);
             }
             // Each thread takes one semaphore permit before it starts, so at most threadLimit
             // decryptions run at once. The release is assumed to happen inside
             // GeneralDecryptorThread once it finishes, since the loop blocks until a permit frees
             // up. With 10 entries and a limit of 3, the fourth start waits until one of the first
             // three threads gives its permit back.
-            iterator = ((Map)hashMap).values().iterator();
+            iterator = decryptors.values().iterator();
             while (iterator.hasNext())
             {
-                var generalDecryptorThread1 = (GeneralDecryptorThread)iterator.next();
+                var generalDecryptorThread = (GeneralDecryptorThread)iterator.next();
                 semaphore.acquireUninterruptibly();
-                generalDecryptorThread1.start();
+                generalDecryptorThread.start();
             }
             try
             {
@@ -274,9 +271,9 @@ namespace be.business.connector.gfddpp.utils
             }
             catch (IllegalArgumentException illegalArgumentException)
             {
-                LOG.debug((object)new StringBuilder().append("Incorrect Thread configuration : ").append((object)illegalArgumentException).toString());
+                LOG.debug(new StringBuilder().append("Incorrect Thread configuration : ").append(illegalArgumentException).toString());
             }
-            return hashMap;
+            return decryptors;
         }
 
         private static void addIfNotBlank(Map metadata, string key, string value)
