@@ -323,12 +323,12 @@ public class RequestCreatorUtils
 		{
 			content = new StringBuilder().append(dGuid).append(";").append(formattedDate).toString();
 		}
-		byte[] array;
+		byte[] encodedSignature;
 		try
 		{
 			// The raw signature bytes are Base64-encoded before being stored. The public key is
 			// stored in its encoded form.
-			array = Base64.encodeBase64(SignatureGenerator.sign(content, privateKey, "SHA1withRSA"));
+			encodedSignature = Base64.encodeBase64(SignatureGenerator.sign(content, privateKey, "SHA1withRSA"));
 		}
 		catch (global::System.Exception ex)
 		{
@@ -336,7 +336,7 @@ public class RequestCreatorUtils
 		}
 		PatientSignature patientSignature = new PatientSignature();
 		patientSignature.setPublickey(publicKey.getEncoded());
-		patientSignature.setSignature(array);
+		patientSignature.setSignature(encodedSignature);
 		try
 		{
 			// The PatientSignature element is marshalled to XML, and its UTF-8 bytes become the
@@ -394,10 +394,10 @@ public class RequestCreatorUtils
 		}
 		// The tipsystem signature always signs "<niss>;yyyyMMdd". No dGuid takes part.
 		string content = new StringBuilder().append(niss).append(";").append(simpleDateFormat.format(currentXmlGregorianCalendar.toGregorianCalendar().getTime())).toString();
-		byte[] array;
+		byte[] encodedSignature;
 		try
 		{
-			array = Base64.encodeBase64(SignatureGenerator.sign(content, privateKey, "SHA1withRSA"));
+			encodedSignature = Base64.encodeBase64(SignatureGenerator.sign(content, privateKey, "SHA1withRSA"));
 		}
 		catch (global::System.Exception ex)
 		{
@@ -405,7 +405,7 @@ public class RequestCreatorUtils
 		}
 		PatientSignature patientSignature = new PatientSignature();
 		patientSignature.setPublickey(publicKey.getEncoded());
-		patientSignature.setSignature(array);
+		patientSignature.setSignature(encodedSignature);
 		try
 		{
 			patientSignatureType.setSignature(String.instancehelper_getBytes(RequestCreatorUtils.jaxContextCentralizer.toXml(global::ikvm.runtime.Util.getClassFromTypeHandle(typeof(PatientSignature).TypeHandle), patientSignature), Charsets.UTF_8));
