@@ -45,8 +45,7 @@ namespace be.business.connector.gfddpp.utils
 			}
 			catch (DatatypeConfigurationException)
 			{
-				string label = I18nHelper.getLabel("error.technical");
-				throw new IntegrationModuleException(label);
+				throw new IntegrationModuleException(I18nHelper.getLabel("error.technical"));
 			}
 			return result;
 		}
@@ -107,7 +106,7 @@ namespace be.business.connector.gfddpp.utils
 			115,
 			130
 		})]
-		private bool isInSystemKeyStore(string alias)
+		private bool isMissingFromSystemKeyStore(string alias)
 		{
 			// Returns true when no keystore file for the alias is found, and false when one
 			// exists.
