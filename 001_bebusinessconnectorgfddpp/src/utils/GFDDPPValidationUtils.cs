@@ -154,7 +154,7 @@ namespace be.business.connector.gfddpp.utils
             {
                 errors.add(createError(MSStatusCode.MEDICATION_SCHEME_ORGANIZATION_INFORMATION_SPECIFIED, ReferenceType.validationErrorType, java.lang.Integer.toString(errors.size() + 1)));
             }
-            if (CollectionUtils.isEmpty((Collection)storeDataEntriesRequest.getDataEntries()))
+            if (CollectionUtils.isEmpty(storeDataEntriesRequest.getDataEntries()))
             {
                 errors.add(createError(MSStatusCode.MEDICATION_SCHEME_NO_DATAENTRIES, ReferenceType.validationErrorType, java.lang.Integer.toString(errors.size() + 1)));
             }
@@ -232,8 +232,7 @@ namespace be.business.connector.gfddpp.utils
                     {
                         try
                         {
-                            List validateResult = MedicationSchemeValidator.validateMedicationScheme(source, formatCode);
-                            Iterator results = validateResult.iterator();
+                            Iterator results = MedicationSchemeValidator.validateMedicationScheme(source, formatCode).iterator();
                             while (results.hasNext())
                             {
                                 string error = (string)results.next();
@@ -272,9 +271,7 @@ namespace be.business.connector.gfddpp.utils
             try
             {
                 stream = new ByteArrayInputStream(businessData);
-                DOMSource source = new DOMSource(getSourceParser().parse((InputStream)stream));
-
-                return source;
+                return new DOMSource(getSourceParser().parse(stream));
             }
             catch (IOException e)
             {
@@ -292,7 +289,7 @@ namespace be.business.connector.gfddpp.utils
             }
             finally
             {
-                IOUtils.closeQuietly((InputStream)stream);
+                IOUtils.closeQuietly(stream);
             }
 
             return null;
