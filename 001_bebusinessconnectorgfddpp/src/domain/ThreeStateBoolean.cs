@@ -61,13 +61,13 @@ namespace be.business.connector.gfddpp.domain
 		{
 			// Copy of the master array, so callers cannot alter the shared constants list.
 			global::be.business.connector.gfddpp.domain.ThreeStateBoolean[] result = new global::be.business.connector.gfddpp.domain.ThreeStateBoolean[allValues.Length];
-			global::IKVM.Runtime.ByteCodeHelper.arraycopy_fast((global::System.Array)allValues, 0, (global::System.Array)result, 0, allValues.Length);
+			global::IKVM.Runtime.ByteCodeHelper.arraycopy_fast(allValues, 0, result, 0, allValues.Length);
 			return result;
 		}
 
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
 		[global::IKVM.Attributes.LineNumberTable(1)]
-		public static global::be.business.connector.gfddpp.domain.ThreeStateBoolean valueOf(string str) => (global::be.business.connector.gfddpp.domain.ThreeStateBoolean)global::java.lang.Enum.valueOf(global::ikvm.@internal.ClassLiteral<global::be.business.connector.gfddpp.domain.ThreeStateBoolean>.Value, str);
+		public static global::be.business.connector.gfddpp.domain.ThreeStateBoolean valueOf(string name) => (global::be.business.connector.gfddpp.domain.ThreeStateBoolean)global::java.lang.Enum.valueOf(global::ikvm.@internal.ClassLiteral<global::be.business.connector.gfddpp.domain.ThreeStateBoolean>.Value, name);
 
 		[global::IKVM.Attributes.Modifiers(global::IKVM.Attributes.Modifiers.Public | global::IKVM.Attributes.Modifiers.Static | global::IKVM.Attributes.Modifiers.Final | global::IKVM.Attributes.Modifiers.Enum)]
 		public static global::be.business.connector.gfddpp.domain.ThreeStateBoolean TRUE

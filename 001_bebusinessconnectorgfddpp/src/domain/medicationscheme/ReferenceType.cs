@@ -58,9 +58,9 @@ namespace be.business.connector.gfddpp.domain.medicationscheme
 			return (ReferenceType[])allValues.Clone();
 		}
 
-		public static ReferenceType valueOf(string str)
+		public static ReferenceType valueOf(string name)
 		{
-			if (str == null)
+			if (name == null)
 			{
 				// A null name throws rather than returning null. This matches the behaviour of
 				// Java enum valueOf.
@@ -70,12 +70,12 @@ namespace be.business.connector.gfddpp.domain.medicationscheme
 			{
 				// The == here is C# string equality, so the match is exact and case-sensitive. For
 				// example, "subject_ssin" falls through to the exception.
-				if (type.name() == str)
+				if (type.name() == name)
 				{
 					return type;
 				}
 			}
-			throw new java.lang.IllegalArgumentException("No enum constant " + typeof(ReferenceType).FullName + "." + str);
+			throw new java.lang.IllegalArgumentException("No enum constant " + typeof(ReferenceType).FullName + "." + name);
 		}
 
 		public string value()

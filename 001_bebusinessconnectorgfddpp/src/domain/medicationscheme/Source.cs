@@ -53,7 +53,7 @@ namespace be.business.connector.gfddpp.domain.medicationscheme
 		/// </summary>
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
 		[global::IKVM.Attributes.LineNumberTable(1)]
-		public static global::be.business.connector.gfddpp.domain.medicationscheme.Source valueOf(string str) => (global::be.business.connector.gfddpp.domain.medicationscheme.Source)global::java.lang.Enum.valueOf(global::ikvm.@internal.ClassLiteral<global::be.business.connector.gfddpp.domain.medicationscheme.Source>.Value, str);
+		public static global::be.business.connector.gfddpp.domain.medicationscheme.Source valueOf(string name) => (global::be.business.connector.gfddpp.domain.medicationscheme.Source)global::java.lang.Enum.valueOf(global::ikvm.@internal.ClassLiteral<global::be.business.connector.gfddpp.domain.medicationscheme.Source>.Value, name);
 
 		[global::IKVM.Attributes.LineNumberTable(new byte[] { 159, 146, 112, 112, 112, 240, 60 })]
 		static Source()
@@ -90,7 +90,7 @@ namespace be.business.connector.gfddpp.domain.medicationscheme
 			// A fresh copy on every call, so changing the returned array leaves later calls
 			// unaffected.
 			global::be.business.connector.gfddpp.domain.medicationscheme.Source[] result = new global::be.business.connector.gfddpp.domain.medicationscheme.Source[allValues.Length];
-			global::IKVM.Runtime.ByteCodeHelper.arraycopy_fast((global::System.Array)allValues, 0, (global::System.Array)result, 0, allValues.Length);
+			global::IKVM.Runtime.ByteCodeHelper.arraycopy_fast(allValues, 0, result, 0, allValues.Length);
 			return result;
 		}
 
