@@ -12,7 +12,7 @@ namespace Gfddpp.Tests
 {
 	public class AspectTests
 	{
-		// Job 15 in mock mode: the call goes through its around-closure and the timing aspect into the
+		// Registering medication scheme entries in mock mode: the call goes through its around-closure and the timing aspect into the
 		// woven body, returns the body's answer and logs a timing line with the method's [Profiled] tag.
 		[Fact]
 		public void ModuleCallIsTimedUnderItsProfiledTag()
