@@ -24,7 +24,7 @@ public class JavaTests : System.IDisposable
 		DirectoryInfo d = new DirectoryInfo(System.AppContext.BaseDirectory);
 		while (!Directory.Exists(Path.Combine(d.FullName, "002_ExecutorTool", "config"))) d = d.Parent;
 		string config = Path.Combine(d.FullName, "002_ExecutorTool", "config");
-		dir = Path.Combine(Path.GetTempPath(), "h1-java-" + System.Guid.NewGuid().ToString("N"));
+		dir = Path.Combine(Path.GetTempPath(), "gfddpp-java-tests-" + System.Guid.NewGuid().ToString("N"));
 		Directory.CreateDirectory(dir);
 		string file = Path.Combine(dir, "config.properties");
 		File.WriteAllText(file, File.ReadAllText(Path.Combine(config, "config.properties")).Replace("data.dir=${config.dir}/data", "data.dir=" + dir.Replace('\\', '/') + "/data"));

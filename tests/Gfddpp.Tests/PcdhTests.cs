@@ -80,7 +80,7 @@ public class PcdhTests
 		// A product key that KGSS no longer has: its fetch fails in a worker thread, and getData says so.
 		string other = ModuleSetup.Patient();
 		Registered(other, "Ibuprofen");
-		new DirectoryInfo(Path.Combine(ModuleSetup.Folder("KEYSTORE_DIR"), "kgss")).GetFiles("*.key").OrderBy(f => f.LastWriteTimeUtc).Last().Delete();
+		new DirectoryInfo(Path.Combine(ModuleSetup.Property("KEYSTORE_DIR"), "kgss")).GetFiles("*.key").OrderBy(f => f.LastWriteTimeUtc).Last().Delete();
 		Assert.Throws<IntegrationModuleException>(() => pcdh.getData("INSS", other, "medicationhistory", "FULL", false, null, false, ThreeStateBoolean.NULL));
 	}
 
@@ -91,7 +91,7 @@ public class PcdhTests
 		string patient = ModuleSetup.Patient();
 		Events ids = Registered(patient, "Paracetamol");
 		PCDHIntegrationModule pcdh = new PCDHIntegrationModuleImpl();
-		Assert.Equal(ModuleSetup.Folder("KEYSTORE_RIZIV_KBO"), pcdh.getPharmacyDetails("INSS", patient, ModuleSetup.DGuid(ids), "EMERGENCY", "Patient unconscious", false, ThreeStateBoolean.NULL));
+		Assert.Equal(ModuleSetup.Property("KEYSTORE_RIZIV_KBO"), pcdh.getPharmacyDetails("INSS", patient, ModuleSetup.DGuid(ids), "EMERGENCY", "Patient unconscious", false, ThreeStateBoolean.NULL));
 		Assert.Throws<IntegrationModuleException>(() => pcdh.getPharmacyDetails("INSS", patient, "", "EMERGENCY", "Patient unconscious", false, ThreeStateBoolean.NULL));
 		// PCDH's refusal is reported, by its code, also where none of its messages is in the user's language.
 		CultureInfo culture = CultureInfo.CurrentCulture;

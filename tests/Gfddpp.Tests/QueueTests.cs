@@ -20,7 +20,7 @@ public class QueueTests
 	private static void Empty()
 	{
 		foreach (string key in new[] { "MESSAGE_QUEUE_FOLDER", "STATUS_MESSAGE_QUEUE_FOLDER" })
-			if (Directory.Exists(ModuleSetup.Folder(key))) foreach (string f in Directory.GetFiles(ModuleSetup.Folder(key))) File.Delete(f);
+			if (Directory.Exists(ModuleSetup.Property(key))) foreach (string f in Directory.GetFiles(ModuleSetup.Property(key))) File.Delete(f);
 	}
 
 	[Fact]
@@ -86,7 +86,7 @@ public class QueueTests
 		tip.archivePrescription("");
 		Assert.True(Task.Run(ModuleSetup.Send).Wait(20000));
 		Assert.True(ModuleSetup.Queue().isEmpty());
-		Assert.NotEmpty(Directory.GetFiles(ModuleSetup.Folder("INVALID_FOLDER"), "*.xml"));
+		Assert.NotEmpty(Directory.GetFiles(ModuleSetup.Property("INVALID_FOLDER"), "*.xml"));
 		tip.shutdownGracefully();
 	}
 }

@@ -25,7 +25,7 @@ internal static class ModuleSetup
 	{
 		DirectoryInfo d = new DirectoryInfo(AppContext.BaseDirectory);
 		while (!Directory.Exists(Path.Combine(d.FullName, "002_ExecutorTool", "config"))) d = d.Parent;
-		string src = Path.Combine(d.FullName, "002_ExecutorTool", "config"), dst = Path.Combine(Path.GetTempPath(), "h7-" + Guid.NewGuid().ToString("N"));
+		string src = Path.Combine(d.FullName, "002_ExecutorTool", "config"), dst = Path.Combine(Path.GetTempPath(), "gfddpp-module-tests-" + Guid.NewGuid().ToString("N"));
 		Directory.CreateDirectory(Path.Combine(dst, "mock"));
 		foreach (string f in Directory.GetFiles(src, "*.*", SearchOption.AllDirectories))
 			if (f.EndsWith(".properties") || f.Contains(Path.DirectorySeparatorChar + "mock" + Path.DirectorySeparatorChar)) File.Copy(f, Path.Combine(dst, Path.GetRelativePath(src, f)));
@@ -49,7 +49,7 @@ internal static class ModuleSetup
 		Session.getInstance().createSession(null);
 	}
 
-	internal static string Folder(string key) => PropertyHandler.getInstance().getProperty(key);
+	internal static string Property(string key) => PropertyHandler.getInstance().getProperty(key);
 
 	internal static MessageQueue Queue() => new MessageQueue(PropertyHandler.getInstance(), EncryptionUtils.getInstance());
 
@@ -161,7 +161,7 @@ public class TipTests
 			if (!mock)
 			{
 				ModuleSetup.Send();
-				Assert.Equal(2, Directory.GetFiles(Path.Combine(ModuleSetup.Folder("data.dir"), "server", "prescriptions", rid)).Length);
+				Assert.Equal(2, Directory.GetFiles(Path.Combine(ModuleSetup.Property("data.dir"), "server", "prescriptions", rid)).Length);
 			}
 			tip.shutdownGracefully();
 		}
