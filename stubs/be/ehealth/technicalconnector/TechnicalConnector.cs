@@ -18,7 +18,7 @@ namespace be.ehealth.technicalconnector.session
 	public class Session : java.lang.Object
 	{
 		internal const string NIHII_PHARMACY = "urn:be:fgov:ehealth:1.0:pharmacy:nihii-number", SSIN = "urn:be:fgov:person:ssin";
-		private const string SAML = "urn:oasis:names:tc:SAML:1.0:assertion";
+		internal const string SAML = "urn:oasis:names:tc:SAML:1.0:assertion";
 		private static readonly Session instance = new Session();
 		private volatile SessionItem session;
 
@@ -96,13 +96,13 @@ namespace be.ehealth.technicalconnector.session
 
 		internal bool isValid()
 		{
-			XmlElement conditions = (XmlElement)token.getAssertion().GetElementsByTagName("Conditions", "urn:oasis:names:tc:SAML:1.0:assertion")[0];
+			XmlElement conditions = (XmlElement)token.getAssertion().GetElementsByTagName("Conditions", Session.SAML)[0];
 			return XmlConvert.ToDateTime(conditions.GetAttribute("NotOnOrAfter"), XmlDateTimeSerializationMode.Utc) > System.DateTime.UtcNow;
 		}
 
 		internal string getAttribute(string name)
 		{
-			foreach (XmlElement a in token.getAssertion().GetElementsByTagName("Attribute", "urn:oasis:names:tc:SAML:1.0:assertion"))
+			foreach (XmlElement a in token.getAssertion().GetElementsByTagName("Attribute", Session.SAML))
 				if (a.GetAttribute("AttributeName") == name) return a.InnerText;
 			return null;
 		}
