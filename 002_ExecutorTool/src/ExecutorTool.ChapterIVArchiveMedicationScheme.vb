@@ -36,9 +36,8 @@ Partial Public Class ExecutorTool
         ' The box is cleared first, so if serialising below raises an error, no earlier reply is
         ' left showing as if it were this one.
         txtConsultResponse.Text = ""
-        ' The response is cast to java.lang.Object so that getClass() is available through IKVM.
-        ' Its runtime class is what gets marshalled to XML.
-        txtConsultResponse.Text = JaxContextCentralizer.getInstance.toXml(CType(chapterIVKmehrResponseWithTimeStampInfo.getKmehrresponse(), java.lang.Object).getClass(), chapterIVKmehrResponseWithTimeStampInfo.getKmehrresponse())
+        ' The response's runtime class is what gets marshalled to XML.
+        txtConsultResponse.Text = JaxContextCentralizer.getInstance.toXml(chapterIVKmehrResponseWithTimeStampInfo.getKmehrresponse().getClass(), chapterIVKmehrResponseWithTimeStampInfo.getKmehrresponse())
         Exit Sub
 Fout:
         showError(Err)
@@ -106,9 +105,9 @@ Fout:
         Dim request As be.business.connector.gfddpp.domain.medicationscheme.protocol.StoreDataEntriesRequest = New be.business.connector.gfddpp.domain.medicationscheme.protocol.StoreDataEntriesRequest()
         ' The empty instance above only supplies the class to unmarshal into. The parsed object
         ' replaces it. Malformed XML raises an error and jumps to Fout.
-        request = JaxContextCentralizer.getInstance.toObject(CType(request, java.lang.Object).getClass(), txtStoreDataEntriesRequest.Text)
+        request = JaxContextCentralizer.getInstance.toObject(request.getClass(), txtStoreDataEntriesRequest.Text)
         Dim response As be.business.connector.gfddpp.domain.medicationscheme.protocol.StoreDataEntriesResponse = GetTIPSystemModule.registerMedicationSchemeEntries(request)
-        txtStoreDataEntriesResponse.Text = JaxContextCentralizer.getInstance.toXml(CType(response, java.lang.Object).getClass(), response)
+        txtStoreDataEntriesResponse.Text = JaxContextCentralizer.getInstance.toXml(response.getClass(), response)
         btnRegisterMedicationSchemeEntries.Enabled = True
         Exit Sub
 Fout:
@@ -120,9 +119,9 @@ Fout:
         On Error GoTo Fout
         Me.btnGetMedicationSchemeTimestamps.Enabled = False
         Dim request As be.business.connector.gfddpp.domain.medicationscheme.protocol.RetrieveTimestampsRequest = New be.business.connector.gfddpp.domain.medicationscheme.protocol.RetrieveTimestampsRequest()
-        request = JaxContextCentralizer.getInstance.toObject(CType(request, java.lang.Object).getClass(), txtRetrieveTimestampsRequest.Text)
+        request = JaxContextCentralizer.getInstance.toObject(request.getClass(), txtRetrieveTimestampsRequest.Text)
         Dim response As be.business.connector.gfddpp.domain.medicationscheme.protocol.RetrieveTimestampsResponse = GetPCDHModule.getMedicationSchemeTimestamps(request)
-        txtRetrieveTimestampsResponse.Text = JaxContextCentralizer.getInstance.toXml(CType(response, java.lang.Object).getClass(), response)
+        txtRetrieveTimestampsResponse.Text = JaxContextCentralizer.getInstance.toXml(response.getClass(), response)
         btnGetMedicationSchemeTimestamps.Enabled = True
         Exit Sub
 Fout:
@@ -134,9 +133,9 @@ Fout:
         On Error GoTo Fout
         Me.btnGetMedicationSchemeEntries.Enabled = False
         Dim request As be.business.connector.gfddpp.domain.medicationscheme.protocol.FetchDataEntriesRequest = New be.business.connector.gfddpp.domain.medicationscheme.protocol.FetchDataEntriesRequest()
-        request = JaxContextCentralizer.getInstance.toObject(CType(request, java.lang.Object).getClass(), txtFetchDataEntriesRequest.Text)
+        request = JaxContextCentralizer.getInstance.toObject(request.getClass(), txtFetchDataEntriesRequest.Text)
         Dim response As be.business.connector.gfddpp.domain.medicationscheme.protocol.FetchDataEntriesResponse = GetPCDHModule.getMedicationSchemeEntries(request)
-        txtFetchDataEntriesResponse.Text = JaxContextCentralizer.getInstance.toXml(CType(response, java.lang.Object).getClass(), response)
+        txtFetchDataEntriesResponse.Text = JaxContextCentralizer.getInstance.toXml(response.getClass(), response)
         btnGetMedicationSchemeEntries.Enabled = True
         Exit Sub
 Fout:

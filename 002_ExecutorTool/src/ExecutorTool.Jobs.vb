@@ -600,13 +600,13 @@ Exception:
 
     ''' <summary>
     ''' Needs a Java Class object for the unmarshaller, so getClass is called on a throwaway
-    ''' instance cast to java.lang.Object.
+    ''' instance.
     ''' </summary>
     Private Function parseFolderType(xmlResourceString As String) As FolderType
         On Error GoTo Exception
 
         Dim folder As New FolderType
-        Return DirectCast(JaxContextCentralizer.getInstance.toObject(DirectCast(folder, java.lang.Object).getClass(), IOUtils.toByte(xmlResourceString)), FolderType)
+        Return DirectCast(JaxContextCentralizer.getInstance.toObject(folder.getClass(), IOUtils.toByte(xmlResourceString)), FolderType)
 
 ' On error the message is shown and the function returns Nothing, because control falls off the
 ' end without a Return.
