@@ -11,8 +11,6 @@ Imports be.ehealth.business.kmehrcommons
 Partial Public Class ExecutorTool
     Inherits System.Windows.Forms.Form
 
-    'Required by the Windows Form Designer
-
     Private Sub performTestConsultation()
         ' Any error from parsing, building, the service call or validation jumps to Fout. The rest
         ' of the steps are skipped.

@@ -163,20 +163,20 @@ Partial Public Class ExecutorTool
 
             ' Splitting on a single space means a config path containing spaces is cut at the
             ' first space, and only the first piece is used.
-            For Each itm As String In Command().Split(" ")
-                If InStr(itm, "-config=") <> 0 Then
+            For Each argument As String In Command().Split(" ")
+                If InStr(argument, "-config=") <> 0 Then
                     configFound = True
                     ' 8 is the length of "-config=", so the token must start with that prefix. For
                     ' example, "-config=c:\a.properties" gives "c:\a.properties".
-                    strConfig = itm.ToString.Substring(8)
+                    strConfig = argument.Substring(8)
                     Debug.Print("Config file used  " & strConfig)
                 End If
 
-                If InStr(itm, "-configValidation=") <> 0 Then
+                If InStr(argument, "-configValidation=") <> 0 Then
                     configValidationFound = True
                     ' 18 is the length of "-configValidation=", with the same rule that the token
                     ' must start with the prefix.
-                    strConfigValidation = itm.ToString.Substring(18)
+                    strConfigValidation = argument.Substring(18)
                     Debug.Print("Config file used  " & strConfigValidation)
                 End If
 
@@ -192,9 +192,7 @@ Partial Public Class ExecutorTool
             If (Not String.IsNullOrEmpty(strConfig)) And (Not String.IsNullOrEmpty(strConfigValidation)) Then
                 ApplicationConfig.getInstance.initialize(strConfig, strConfigValidation)
                 systemInitialized = True
-            Else
             End If
-        Else
         End If
     End Sub
 
@@ -202,8 +200,8 @@ Partial Public Class ExecutorTool
     ''' Shows the description of the current Err object, which holds the exception raised by the
     ''' failing call.
     ''' </summary>
-    Private Sub showError(p1 As ErrObject)
-        Call MessageBox.Show(p1.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+    Private Sub showError(errorInfo As ErrObject)
+        Call MessageBox.Show(errorInfo.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 
@@ -270,9 +268,8 @@ Exception:
     Private Sub CreateFeedbackBtn_Click(sender As Object, e As EventArgs) Handles CreateFeedbackBtn.Click
         On Error GoTo Exception
         CreateFeedbackBtn.Enabled = False
-        Dim encoding As New UTF8Encoding
         ' The feedback text is sent as UTF-8 bytes.
-        Dim messageBytes As Byte() = encoding.GetBytes(CreateFeedbackContent.Text)
+        Dim messageBytes As Byte() = New UTF8Encoding().GetBytes(CreateFeedbackContent.Text)
         ' Long.Parse throws if the prescriber field is empty or not numeric, which jumps to the
         ' error handler. This uses the ExecutorV3_1 checkbox, not ExecutorV3.
         Call GetRecipeModule(ExecutorV3_1.Checked).createFeedback(Long.Parse(CreateFeedbackPrescriber.Text), CreateFeedbackRID.Text, messageBytes)
