@@ -63,8 +63,8 @@ Fout:
                 transaction.setTime(New org.joda.time.DateTime())
             Next
             For i As Integer = 0 To folder.getPatient().getIds().size() - 1
-                Dim idType As IDPATIENT = folder.getPatient().getIds().get(i)
-                idType.setValue(patientInss)
+                Dim patientId As IDPATIENT = folder.getPatient().getIds().get(i)
+                patientId.setValue(patientInss)
             Next
         End If
 

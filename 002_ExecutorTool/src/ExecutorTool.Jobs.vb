@@ -599,11 +599,11 @@ Exception:
     ''' Needs a Java Class object for the unmarshaller, so getClass is called on a throwaway
     ''' instance.
     ''' </summary>
-    Private Function parseFolderType(xmlResourceString As String) As FolderType
+    Private Function parseFolderType(folderXml As String) As FolderType
         On Error GoTo Exception
 
         Dim folder As New FolderType
-        Return DirectCast(JaxContextCentralizer.getInstance.toObject(folder.getClass(), IOUtils.toByte(xmlResourceString)), FolderType)
+        Return DirectCast(JaxContextCentralizer.getInstance.toObject(folder.getClass(), IOUtils.toByte(folderXml)), FolderType)
 
 ' On error the message is shown and the function returns Nothing, because control falls off the
 ' end without a Return.
