@@ -57,42 +57,42 @@ namespace be.business.connector.mycarenet
 			using (SHA256 sha = SHA256.Create()) return sha.ComputeHash(Encoding.UTF8.GetBytes(key));
 		}
 
-		internal static Insurability insurability(string[] f, int version)
+		internal static Insurability insurability(string[] fields, int version)
 		{
-			for (int i = 0; i < f.Length; i++) f[i] = (f[i] ?? "").Trim();
-			bool byMutuality = f[PATIENT].Length == 0;
-			if (byMutuality && (f[MUTUALITY].Length == 0 || f[REGNR].Length == 0))
+			for (int i = 0; i < fields.Length; i++) fields[i] = (fields[i] ?? "").Trim();
+			bool byMutuality = fields[PATIENT].Length == 0;
+			if (byMutuality && (fields[MUTUALITY].Length == 0 || fields[REGNR].Length == 0))
 				throw new IntegrationModuleException("Patient identification missing: give the patient's SSIN or the mutuality and registration number");
-			if (!byMutuality && !validSsin(f[PATIENT])) throw new IntegrationModuleException("Invalid patient SSIN: " + f[PATIENT]);
-			if (!DateTime.TryParseExact(f[DATE], "yyyy-MM-dd", CultureInfo.InvariantCulture, DateTimeStyles.None, out DateTime date))
-				throw new IntegrationModuleException("Invalid date (yyyy-MM-dd expected): " + f[DATE]);
-			if (f[TYPE].Length == 0) throw new IntegrationModuleException("Request type missing");
+			if (!byMutuality && !validSsin(fields[PATIENT])) throw new IntegrationModuleException("Invalid patient SSIN: " + fields[PATIENT]);
+			if (!DateTime.TryParseExact(fields[DATE], "yyyy-MM-dd", CultureInfo.InvariantCulture, DateTimeStyles.None, out DateTime date))
+				throw new IntegrationModuleException("Invalid date (yyyy-MM-dd expected): " + fields[DATE]);
+			if (fields[TYPE].Length == 0) throw new IntegrationModuleException("Request type missing");
 
-			string key = byMutuality ? f[MUTUALITY] + "/" + f[REGNR] : f[PATIENT];
-			byte[] h = hash(key);
-			string mutuality = f[MUTUALITY].Length > 0 ? f[MUTUALITY] : mutualityOf(key);
-			string regNr = f[REGNR].Length > 0 ? f[REGNR] : (BitConverter.ToUInt32(h, 2) % 100000000000UL).ToString("00000000000", CultureInfo.InvariantCulture);
+			string key = byMutuality ? fields[MUTUALITY] + "/" + fields[REGNR] : fields[PATIENT];
+			byte[] digest = hash(key);
+			string mutuality = fields[MUTUALITY].Length > 0 ? fields[MUTUALITY] : mutualityOf(key);
+			string regNr = fields[REGNR].Length > 0 ? fields[REGNR] : (BitConverter.ToUInt32(digest, 2) % 100000000000UL).ToString("00000000000", CultureInfo.InvariantCulture);
 			// Age at the requested date from the SSIN's birth date (yymmdd); 65 or over gives the preferential codes.
 			bool senior = false;
 			if (!byMutuality)
 			{
-				int yy = int.Parse(f[PATIENT].Substring(0, 2), CultureInfo.InvariantCulture);
-				int year = 97 - long.Parse(f[PATIENT].Substring(0, 9), CultureInfo.InvariantCulture) % 97 == long.Parse(f[PATIENT].Substring(9), CultureInfo.InvariantCulture) ? 1900 + yy : 2000 + yy;
+				int yy = int.Parse(fields[PATIENT].Substring(0, 2), CultureInfo.InvariantCulture);
+				int year = 97 - long.Parse(fields[PATIENT].Substring(0, 9), CultureInfo.InvariantCulture) % 97 == long.Parse(fields[PATIENT].Substring(9), CultureInfo.InvariantCulture) ? 1900 + yy : 2000 + yy;
 				senior = date.Year - year >= 65;
 			}
-			string ct = senior ? "111" : (h[6] % 4 == 0 ? "131" : "110");
+			string ct = senior ? "111" : (digest[6] % 4 == 0 ? "131" : "110");
 			DateTime begin = new DateTime(date.Year, date.Month, 1);
 
 			string messageId;
 			using (SHA1 sha = SHA1.Create())
-				messageId = "MCN-" + BitConverter.ToString(sha.ComputeHash(Encoding.UTF8.GetBytes(string.Join("|", f) + "|" + version))).Replace("-", "").Substring(0, 20);
+				messageId = "MCN-" + BitConverter.ToString(sha.ComputeHash(Encoding.UTF8.GetBytes(string.Join("|", fields) + "|" + version))).Replace("-", "").Substring(0, 20);
 			XElement answer = new XElement("InsurabilityResponse", new XAttribute("version", version), new XAttribute("messageId", messageId),
 				new XElement("Request",
-					new XElement("PharmacyNihii", f[NIHII]), new XElement("PharmacyHolder", f[HOLDER]), new XElement("PharmacistSsin", f[PHARMACIST]),
-					new XElement("Date", f[DATE]), new XElement("Type", f[TYPE]), new XElement("PackageName", f[PACKAGE]),
-					new XElement("Reference", f[REFERENCE]), new XElement("UserReference", f[USERREF])),
-				new XElement("Patient", new XElement("Ssin", f[PATIENT]), new XElement("Mutuality", mutuality), new XElement("RegNrWithMut", regNr)),
-				new XElement("Insurability", new XElement("CT1", ct), new XElement("CT2", ct), new XElement("PaymentApproval", h[7] % 5 != 0),
+					new XElement("PharmacyNihii", fields[NIHII]), new XElement("PharmacyHolder", fields[HOLDER]), new XElement("PharmacistSsin", fields[PHARMACIST]),
+					new XElement("Date", fields[DATE]), new XElement("Type", fields[TYPE]), new XElement("PackageName", fields[PACKAGE]),
+					new XElement("Reference", fields[REFERENCE]), new XElement("UserReference", fields[USERREF])),
+				new XElement("Patient", new XElement("Ssin", fields[PATIENT]), new XElement("Mutuality", mutuality), new XElement("RegNrWithMut", regNr)),
+				new XElement("Insurability", new XElement("CT1", ct), new XElement("CT2", ct), new XElement("PaymentApproval", digest[7] % 5 != 0),
 					new XElement("Period", new XElement("Begin", begin.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture)),
 						new XElement("End", begin.AddMonths(1).AddDays(-1).ToString("yyyy-MM-dd", CultureInfo.InvariantCulture)))));
 			return new Insurability(answer.ToString(), messageId);

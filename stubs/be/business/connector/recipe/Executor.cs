@@ -57,12 +57,12 @@ namespace be.business.connector.recipe.executor
 
 		internal static string dataFolder()
 		{
-			string p = PropertyHandler.getInstance().getProperty("recipe.data.folder");
-			if (string.IsNullOrEmpty(p)) p = "002_ExecutorTool/config/recipe";
-			if (Path.IsPathRooted(p) || Directory.Exists(p)) return Path.GetFullPath(p);
-			for (var d = new DirectoryInfo(AppContext.BaseDirectory); d != null; d = d.Parent)
-				if (Directory.Exists(Path.Combine(d.FullName, p))) return Path.Combine(d.FullName, p);
-			throw new IntegrationModuleException("Recipe data folder not found: " + p);
+			string folder = PropertyHandler.getInstance().getProperty("recipe.data.folder");
+			if (string.IsNullOrEmpty(folder)) folder = "002_ExecutorTool/config/recipe";
+			if (Path.IsPathRooted(folder) || Directory.Exists(folder)) return Path.GetFullPath(folder);
+			for (var dir = new DirectoryInfo(AppContext.BaseDirectory); dir != null; dir = dir.Parent)
+				if (Directory.Exists(Path.Combine(dir.FullName, folder))) return Path.Combine(dir.FullName, folder);
+			throw new IntegrationModuleException("Recipe data folder not found: " + folder);
 		}
 
 		static XElement load(string rid)
@@ -76,33 +76,33 @@ namespace be.business.connector.recipe.executor
 		/// <summary>Where statuses and feedback are written: ${data.dir}/recipe, else state/ in the data folder.</summary>
 		static string stateFolder()
 		{
-			string d = PropertyHandler.getInstance().getProperty("data.dir");
-			return string.IsNullOrEmpty(d) ? Path.Combine(dataFolder(), "state") : Path.Combine(Path.GetFullPath(d), "recipe");
+			string dataDir = PropertyHandler.getInstance().getProperty("data.dir");
+			return string.IsNullOrEmpty(dataDir) ? Path.Combine(dataFolder(), "state") : Path.Combine(Path.GetFullPath(dataDir), "recipe");
 		}
 
 		static string statusFile(string rid) => Path.Combine(stateFolder(), rid.Trim() + ".status");
 
-		static string status(string rid, XElement p)
+		static string status(string rid, XElement prescription)
 		{
-			string f = statusFile(rid);
-			return File.Exists(f) ? File.ReadAllLines(f)[0].Trim() : ((string)p.Attribute("status") ?? NOT_DELIVERED);
+			string file = statusFile(rid);
+			return File.Exists(file) ? File.ReadAllLines(file)[0].Trim() : ((string)prescription.Attribute("status") ?? NOT_DELIVERED);
 		}
 
 		internal static GetPrescriptionForExecutorResult getPrescription(string rid)
 		{
 			lock (sync)
 			{
-				XElement p = load(rid);
-				string st = status(rid, p);
-				if (st != NOT_DELIVERED) throw new IntegrationModuleException("Prescription " + rid + " has status " + st + " and cannot be delivered");
-				DateTime created = DateTime.Parse((string)p.Attribute("creationDate"), CultureInfo.InvariantCulture, DateTimeStyles.AssumeLocal);
-				java.util.Calendar cal = java.util.Calendar.getInstance();
-				cal.setTime(new java.util.Date((long)(created.ToUniversalTime() - new DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)).TotalMilliseconds));
-				string patient = (string)p.Attribute("patientId");
+				XElement prescription = load(rid);
+				string current = status(rid, prescription);
+				if (current != NOT_DELIVERED) throw new IntegrationModuleException("Prescription " + rid + " has status " + current + " and cannot be delivered");
+				DateTime created = DateTime.Parse((string)prescription.Attribute("creationDate"), CultureInfo.InvariantCulture, DateTimeStyles.AssumeLocal);
+				java.util.Calendar calendar = java.util.Calendar.getInstance();
+				calendar.setTime(new java.util.Date((long)(created.ToUniversalTime() - new DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)).TotalMilliseconds));
+				string patient = (string)prescription.Attribute("patientId");
 				string insurability = mycarenet.MyCareNetServer.insurability(new[] { null, null, null, null, PropertyHandler.getInstance().getProperty("pharmacy-holder.nihii"),
 					created.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture), "F", patient, null, null, null, rid, null }, 1).getXml();
-				return new GetPrescriptionForExecutorResult(cal, (string)p.Attribute("prescriberId"), patient,
-					Encoding.UTF8.GetBytes(p.Element("content").Value.Trim()), insurability, (bool?)p.Attribute("feedbackAllowed") ?? false);
+				return new GetPrescriptionForExecutorResult(calendar, (string)prescription.Attribute("prescriberId"), patient,
+					Encoding.UTF8.GetBytes(prescription.Element("content").Value.Trim()), insurability, (bool?)prescription.Attribute("feedbackAllowed") ?? false);
 			}
 		}
 
@@ -110,9 +110,9 @@ namespace be.business.connector.recipe.executor
 		{
 			lock (sync)
 			{
-				string st = status(rid, load(rid));
-				if (Array.IndexOf(allowedFrom[target], st) < 0)
-					throw new IntegrationModuleException("Prescription " + rid + " has status " + st + " and cannot become " + target);
+				string current = status(rid, load(rid));
+				if (Array.IndexOf(allowedFrom[target], current) < 0)
+					throw new IntegrationModuleException("Prescription " + rid + " has status " + current + " and cannot become " + target);
 				Directory.CreateDirectory(Path.GetDirectoryName(statusFile(rid)));
 				File.WriteAllLines(statusFile(rid), reason == null ? new[] { target } : new[] { target, reason });
 			}
@@ -122,9 +122,9 @@ namespace be.business.connector.recipe.executor
 		{
 			lock (sync)
 			{
-				XElement p = load(rid);
-				if (!((bool?)p.Attribute("feedbackAllowed") ?? false)) throw new IntegrationModuleException("Prescription " + rid + " allows no feedback");
-				if (long.Parse((string)p.Attribute("prescriberId"), CultureInfo.InvariantCulture) != prescriberId)
+				XElement prescription = load(rid);
+				if (!((bool?)prescription.Attribute("feedbackAllowed") ?? false)) throw new IntegrationModuleException("Prescription " + rid + " allows no feedback");
+				if (long.Parse((string)prescription.Attribute("prescriberId"), CultureInfo.InvariantCulture) != prescriberId)
 					throw new IntegrationModuleException(prescriberId + " is not the prescriber of prescription " + rid);
 				if (content == null || content.Length == 0) throw new IntegrationModuleException("Feedback content is empty");
 				string dir = Path.Combine(stateFolder(), "feedback", prescriberId.ToString(CultureInfo.InvariantCulture));
@@ -137,13 +137,13 @@ namespace be.business.connector.recipe.executor
 		internal static java.util.List listNotifications(bool readFlag)
 		{
 			var list = new java.util.ArrayList();
-			foreach (XElement n in XElement.Load(Path.Combine(dataFolder(), "notifications.xml")).Elements("notification"))
+			foreach (XElement notification in XElement.Load(Path.Combine(dataFolder(), "notifications.xml")).Elements("notification"))
 			{
-				if (!readFlag && ((bool?)n.Attribute("read") ?? false)) continue;
-				DateTime sent = DateTime.Parse((string)n.Attribute("sentDate"), CultureInfo.InvariantCulture, DateTimeStyles.AssumeLocal);
-				list.add(new ListNotificationsItem((string)n.Attribute("sentBy"),
+				if (!readFlag && ((bool?)notification.Attribute("read") ?? false)) continue;
+				DateTime sent = DateTime.Parse((string)notification.Attribute("sentDate"), CultureInfo.InvariantCulture, DateTimeStyles.AssumeLocal);
+				list.add(new ListNotificationsItem((string)notification.Attribute("sentBy"),
 					new java.util.Date((long)(sent.ToUniversalTime() - new DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)).TotalMilliseconds),
-					Encoding.UTF8.GetBytes(n.Value.Trim())));
+					Encoding.UTF8.GetBytes(notification.Value.Trim())));
 			}
 			return list;
 		}

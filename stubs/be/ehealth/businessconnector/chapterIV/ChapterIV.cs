@@ -221,20 +221,20 @@ namespace be.ehealth.businessconnector.chapterIV
 			folder.getIds().add(KmehrCode.Of<IDKMEHR>("ID-KMEHR", "1"));
 			PersonType patient = new PersonType();
 			patient.getIds().add(KmehrCode.Of<IDPATIENT>("ID-PATIENT", inss));
-			foreach (string n in Items<string>(asked.getPatient().getFirstnames())) patient.getFirstnames().add(n);
+			foreach (string firstname in Items<string>(asked.getPatient().getFirstnames())) patient.getFirstnames().add(firstname);
 			patient.setFamilyname(asked.getPatient().getFamilyname());
 			folder.setPatient(patient);
-			int n0 = 0;
+			int answerNumber = 0;
 			foreach (TransactionType t in Items<TransactionType>(asked.getTransactions()))
 				foreach (ItemType item in Items<ItemType>(t.getItems()))
 				{
 					if (!Items<CDITEM>(item.getCds()).Any(c => c.getValue() == "chapter4reference")) continue;
 					string paragraph = Items<ContentType>(item.getContents()).SelectMany(c => Items<CDCONTENT>(c.getCds())).Select(c => c.getValue()).FirstOrDefault();
 					if (string.IsNullOrWhiteSpace(paragraph)) throw new TechnicalConnectorException("A chapter4reference item names no paragraph");
-					byte[] h;
-					using (SHA256 sha = SHA256.Create()) h = sha.ComputeHash(Encoding.UTF8.GetBytes(inss + "|" + paragraph.Trim() + "|" + start.toString("yyyy-MM-dd")));
+					byte[] digest;
+					using (SHA256 sha = SHA256.Create()) digest = sha.ComputeHash(Encoding.UTF8.GetBytes(inss + "|" + paragraph.Trim() + "|" + start.toString("yyyy-MM-dd")));
 					TransactionType answer = new TransactionType();
-					answer.getIds().add(KmehrCode.Of<IDKMEHR>("ID-KMEHR", (++n0).ToString(System.Globalization.CultureInfo.InvariantCulture)));
+					answer.getIds().add(KmehrCode.Of<IDKMEHR>("ID-KMEHR", (++answerNumber).ToString(System.Globalization.CultureInfo.InvariantCulture)));
 					answer.getCds().add(KmehrCode.Of<CDTRANSACTION>("CD-TRANSACTION-MYCARENET", "agreementresponse"));
 					answer.setAuthor(insurer); answer.setDate(now); answer.setTime(now); answer.setIscomplete(true); answer.setIsvalidated(true);
 					ItemType agreement = new ItemType();
@@ -242,8 +242,8 @@ namespace be.ehealth.businessconnector.chapterIV
 					agreement.getCds().add(KmehrCode.Of<CDITEM>("CD-ITEM-MYCARENET", "chapter4reference"));
 					ContentType content = new ContentType();
 					content.getCds().add(KmehrCode.Of<CDCONTENT>("CD-CHAPTER4PARAGRAPH", paragraph.Trim()));
-					content.getCds().add(KmehrCode.Of<CDCONTENT>("CD-CHAPTER4-DECISION", h[0] % 5 == 0 ? "refusal" : "agreement"));
-					content.getCds().add(KmehrCode.Of<CDCONTENT>("LOCAL", "DECISION-" + BitConverter.ToString(h, 1, 6).Replace("-", "")));
+					content.getCds().add(KmehrCode.Of<CDCONTENT>("CD-CHAPTER4-DECISION", digest[0] % 5 == 0 ? "refusal" : "agreement"));
+					content.getCds().add(KmehrCode.Of<CDCONTENT>("LOCAL", "DECISION-" + BitConverter.ToString(digest, 1, 6).Replace("-", "")));
 					agreement.getContents().add(content);
 					agreement.setBeginmoment(new MomentType()); agreement.getBeginmoment().setDate(start);
 					agreement.setEndmoment(new MomentType()); agreement.getEndmoment().setDate(start.plusMonths(12).minusDays(1));
