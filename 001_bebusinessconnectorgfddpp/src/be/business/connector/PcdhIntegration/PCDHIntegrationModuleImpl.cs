@@ -265,12 +265,12 @@ namespace be.business.connector.PcdhIntegration
         [Profiled(new object[] { (byte)64, "Lorg/perf4j/aop/Profiled;", "logFailuresSeparately", true, "tag", "0.PCDHIntegrationModuleImpl#getMedicationSchemeTimestamps", "logger", "org.perf4j.TimingLogger_Executor" })]
         public virtual RetrieveTimestampsResponse getMedicationSchemeTimestamps(RetrieveTimestampsRequest retrieveTimestampsRequest)
         {
-            JoinPoint jointPoint = Factory.makeJP(timestampsStaticPart, this, this, retrieveTimestampsRequest);
+            JoinPoint joinPoint = Factory.makeJP(timestampsStaticPart, this, this, retrieveTimestampsRequest);
             TimingAspect aspect = TimingAspect.aspectOf();
-            object[] array = new object[3];
-            array[0] = this;
-            array[1] = retrieveTimestampsRequest;
-            array[2] = jointPoint;
+            object[] state = new object[3];
+            state[0] = this;
+            state[1] = retrieveTimestampsRequest;
+            state[2] = joinPoint;
             if (timestampsAnnotation == null)
             {
                 timestampsAnnotation = ClassLiteral<PCDHIntegrationModuleImpl>.Value.getDeclaredMethod(
@@ -279,19 +279,19 @@ namespace be.business.connector.PcdhIntegration
                     GetCallerId()).getAnnotation(ClassLiteral<Profiled>.Value);
             }
             return (RetrieveTimestampsResponse)((AbstractTimingAspect)aspect)
-                .doPerfLogging(new MedicationSchemeTimestampsClosure(array).linkClosureAndJoinPoint(69648),
+                .doPerfLogging(new MedicationSchemeTimestampsClosure(state).linkClosureAndJoinPoint(69648),
                     (Profiled)timestampsAnnotation);
         }
 
         [Profiled(new object[] { (byte)64, "Lorg/perf4j/aop/Profiled;", "logFailuresSeparately", true, "tag", "0.PCDHIntegrationModuleImpl#getMedicationSchemeEntries", "logger", "org.perf4j.TimingLogger_Executor" })]
         public virtual FetchDataEntriesResponse getMedicationSchemeEntries(FetchDataEntriesRequest getMedicationEntriesRequest)
         {
-            JoinPoint jointPoint = Factory.makeJP(entriesStaticPart, this, this, getMedicationEntriesRequest);
+            JoinPoint joinPoint = Factory.makeJP(entriesStaticPart, this, this, getMedicationEntriesRequest);
             TimingAspect aspect = TimingAspect.aspectOf();
-            object[] array = new object[3];
-            array[0] = this;
-            array[1] = getMedicationEntriesRequest;
-            array[2] = jointPoint;
+            object[] state = new object[3];
+            state[0] = this;
+            state[1] = getMedicationEntriesRequest;
+            state[2] = joinPoint;
             if (entriesAnnotation == null)
             {
                 entriesAnnotation = ClassLiteral<PCDHIntegrationModuleImpl>.Value.getDeclaredMethod(
@@ -300,7 +300,7 @@ namespace be.business.connector.PcdhIntegration
                     GetCallerId()).getAnnotation(ClassLiteral<Profiled>.Value);
             }
             return (FetchDataEntriesResponse)((AbstractTimingAspect)aspect)
-                .doPerfLogging(new GetMedicationSchemeEntriesClosure(array).linkClosureAndJoinPoint(69648),
+                .doPerfLogging(new GetMedicationSchemeEntriesClosure(state).linkClosureAndJoinPoint(69648),
                     (Profiled)entriesAnnotation);
         }
 
@@ -317,18 +317,18 @@ namespace be.business.connector.PcdhIntegration
                 Conversions.booleanObject(requestPatientSignature),
                 therapeuticRelationShip
             };
-            JoinPoint jointPoint = Factory.makeJP(pharmacyDetailsStaticPart, this, this, args);
+            JoinPoint joinPoint = Factory.makeJP(pharmacyDetailsStaticPart, this, this, args);
             TimingAspect aspect = TimingAspect.aspectOf();
-            object[] array = new object[9];
-            array[0] = this;
-            array[1] = patientIdType;
-            array[2] = patientId;
-            array[3] = dGuid;
-            array[4] = motivationType;
-            array[5] = motivationText;
-            array[6] = Conversions.booleanObject(requestPatientSignature);
-            array[7] = therapeuticRelationShip;
-            array[8] = jointPoint;
+            object[] state = new object[9];
+            state[0] = this;
+            state[1] = patientIdType;
+            state[2] = patientId;
+            state[3] = dGuid;
+            state[4] = motivationType;
+            state[5] = motivationText;
+            state[6] = Conversions.booleanObject(requestPatientSignature);
+            state[7] = therapeuticRelationShip;
+            state[8] = joinPoint;
             if (pharmacyDetailsAnnotation == null)
             {
                 pharmacyDetailsAnnotation = ClassLiteral<PCDHIntegrationModuleImpl>.Value.getDeclaredMethod(
@@ -346,7 +346,7 @@ namespace be.business.connector.PcdhIntegration
                     GetCallerId()).getAnnotation(ClassLiteral<Profiled>.Value);
             }
             return (string)((AbstractTimingAspect)aspect)
-                .doPerfLogging(new GetPharmacyDetailsClosure(array).linkClosureAndJoinPoint(69648),
+                .doPerfLogging(new GetPharmacyDetailsClosure(state).linkClosureAndJoinPoint(69648),
                     (Profiled)pharmacyDetailsAnnotation);
         }
 
@@ -364,19 +364,19 @@ namespace be.business.connector.PcdhIntegration
                 Conversions.booleanObject(requestPatientSignature),
                 therapeuticRelationShip
             };
-            JoinPoint jointPoint = Factory.makeJP(dataStaticPart, this, this, args);
+            JoinPoint joinPoint = Factory.makeJP(dataStaticPart, this, this, args);
             TimingAspect aspect = TimingAspect.aspectOf();
-            object[] array = new object[10];
-            array[0] = this;
-            array[1] = patientIdType;
-            array[2] = patientId;
-            array[3] = dataType;
-            array[4] = dateRange;
-            array[5] = Conversions.booleanObject(ExcludeOwnData);
-            array[6] = localData;
-            array[7] = Conversions.booleanObject(requestPatientSignature);
-            array[8] = therapeuticRelationShip;
-            array[9] = jointPoint;
+            object[] state = new object[10];
+            state[0] = this;
+            state[1] = patientIdType;
+            state[2] = patientId;
+            state[3] = dataType;
+            state[4] = dateRange;
+            state[5] = Conversions.booleanObject(ExcludeOwnData);
+            state[6] = localData;
+            state[7] = Conversions.booleanObject(requestPatientSignature);
+            state[8] = therapeuticRelationShip;
+            state[9] = joinPoint;
             if (dataAnnotation == null)
             {
                 dataAnnotation = ClassLiteral<PCDHIntegrationModuleImpl>.Value.getDeclaredMethod(
@@ -395,7 +395,7 @@ namespace be.business.connector.PcdhIntegration
                     GetCallerId()).getAnnotation(ClassLiteral<Profiled>.Value);
             }
             return (string)((AbstractTimingAspect)aspect)
-                .doPerfLogging(new GetDataClosure(array).linkClosureAndJoinPoint(69648),
+                .doPerfLogging(new GetDataClosure(state).linkClosureAndJoinPoint(69648),
                     (Profiled)dataAnnotation);
         }
 
@@ -409,15 +409,15 @@ namespace be.business.connector.PcdhIntegration
                 Conversions.booleanObject(requestPatientSignature),
                 therapeuticRelationShip
             };
-            JoinPoint jointPoint = Factory.makeJP(dataTypesStaticPart, this, this, args);
+            JoinPoint joinPoint = Factory.makeJP(dataTypesStaticPart, this, this, args);
             TimingAspect aspect = TimingAspect.aspectOf();
-            object[] array = new object[6];
-            array[0] = this;
-            array[1] = patientIdType;
-            array[2] = patientId;
-            array[3] = Conversions.booleanObject(requestPatientSignature);
-            array[4] = therapeuticRelationShip;
-            array[5] = jointPoint;
+            object[] state = new object[6];
+            state[0] = this;
+            state[1] = patientIdType;
+            state[2] = patientId;
+            state[3] = Conversions.booleanObject(requestPatientSignature);
+            state[4] = therapeuticRelationShip;
+            state[5] = joinPoint;
             if (dataTypesAnnotation == null)
             {
                 dataTypesAnnotation = ClassLiteral<PCDHIntegrationModuleImpl>.Value.getDeclaredMethod(
@@ -432,7 +432,7 @@ namespace be.business.connector.PcdhIntegration
                     GetCallerId()).getAnnotation(ClassLiteral<Profiled>.Value);
             }
             return (string)((AbstractTimingAspect)aspect)
-                .doPerfLogging(new GetDataTypesClosure(array).linkClosureAndJoinPoint(69648),
+                .doPerfLogging(new GetDataTypesClosure(state).linkClosureAndJoinPoint(69648),
                     (Profiled)dataTypesAnnotation);
         }
 
