@@ -160,9 +160,9 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			}
 		}
 
-		private void setMessageQueuePath(string a)
+		private void setMessageQueuePath(string folder)
 		{
-			this.folder = a;
+			this.folder = folder;
 		}
 
 		public virtual string getMessageQueuePath()
@@ -303,13 +303,13 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			56
 		})]
 		[MethodImpl(MethodImplOptions.NoInlining)]
-		private Serializable load(File a)
+		private Serializable load(File itemFile)
 		{
 			FileInputStream fileInputStream = null;
 			ObjectInputStream objectInputStream = null;
 			try
 			{
-				fileInputStream = new FileInputStream(a);
+				fileInputStream = new FileInputStream(itemFile);
 				objectInputStream = new ObjectInputStream(fileInputStream);
 				return this.unserialize(this.unseal((byte[])objectInputStream.readObject()));
 			}
@@ -349,7 +349,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 				}
 				catch (IOException ex)
 				{
-					LOG.error(new java.lang.StringBuilder().append("Can not load file").append(a.getAbsolutePath()).toString(), ex);
+					LOG.error(new java.lang.StringBuilder().append("Can not load file").append(itemFile.getAbsolutePath()).toString(), ex);
 				}
 			}
 		}
@@ -454,9 +454,9 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 		{
 			161, 76, 98, 115
 		})]
-		private byte[] seal(byte[] a)
+		private byte[] seal(byte[] clearBytes)
 		{
-			return this.encryptionUtils.queueEncrypt(a, this.publicKey);
+			return this.encryptionUtils.queueEncrypt(clearBytes, this.publicKey);
 		}
 
 		[LineNumberTable(581)]
@@ -564,19 +564,19 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			137, 100, 111, 98, 143
 		})]
 		[MethodImpl(MethodImplOptions.NoInlining)]
-		private File lockFile(File a)
+		private File lockFile(File itemFile)
 		{
-			if (StringUtils.endsWith(CharSequence.Cast(a.getAbsolutePath()), CharSequence.Cast(FILE_LOCK_SUFFIX)))
+			if (StringUtils.endsWith(CharSequence.Cast(itemFile.getAbsolutePath()), CharSequence.Cast(FILE_LOCK_SUFFIX)))
 			{
-				return a;
+				return itemFile;
 			}
 			// Locking appends "_LOCK" to the full path, so the locked name still sorts right after
 			// its unlocked form and the item stays first in the queue.
-			File file = new File(new java.lang.StringBuilder().append(a.getAbsolutePath()).append(FILE_LOCK_SUFFIX).toString());
+			File file = new File(new java.lang.StringBuilder().append(itemFile.getAbsolutePath()).append(FILE_LOCK_SUFFIX).toString());
 			// The modification time is set to now just before the rename, so the time stamp shows
 			// when the lock was taken.
-			a.setLastModified(new Date().getTime());
-			if (!a.renameTo(file))
+			itemFile.setLastModified(new Date().getTime());
+			if (!itemFile.renameTo(file))
 			{
 				LOG.error("Problem with locking file.");
 			}
@@ -595,17 +595,17 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			111, 98, 145
 		})]
 		[MethodImpl(MethodImplOptions.NoInlining)]
-		private void unlockFile(File a)
+		private void unlockFile(File lockedFile)
 		{
-			if (!StringUtils.endsWith(CharSequence.Cast(a.getAbsolutePath()), CharSequence.Cast(FILE_LOCK_SUFFIX)))
+			if (!StringUtils.endsWith(CharSequence.Cast(lockedFile.getAbsolutePath()), CharSequence.Cast(FILE_LOCK_SUFFIX)))
 			{
 				LOG.info("File to unlock is already unlocked.");
 			}
 			// StringUtils.remove strips every occurrence of "_LOCK" anywhere in the absolute path,
 			// not only the trailing suffix, so a folder path holding that text would produce the
 			// wrong target. When the name has no suffix, the rename targets the same name.
-			File file = new File(StringUtils.remove(a.getAbsolutePath(), FILE_LOCK_SUFFIX));
-			if (!a.renameTo(file))
+			File file = new File(StringUtils.remove(lockedFile.getAbsolutePath(), FILE_LOCK_SUFFIX));
+			if (!lockedFile.renameTo(file))
 			{
 				LOG.error("Problem with unlocking file.");
 			}
@@ -780,17 +780,17 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 			55
 		})]
 		[SignatureAttribute("(Ljava/io/File;)TT;")]
-		private Serializable lockAndLoad(File a)
+		private Serializable lockAndLoad(File itemFile)
 		{
 			FileInputStream fileInputStream = null;
 			ObjectInputStream objectInputStream = null;
 			try
 			{
-				File file = new File(new java.lang.StringBuilder().append(a.getAbsolutePath()).append(FILE_LOCK_SUFFIX).toString());
+				File file = new File(new java.lang.StringBuilder().append(itemFile.getAbsolutePath()).append(FILE_LOCK_SUFFIX).toString());
 				// The file is renamed to its locked name before it is opened, so a failed rename
 				// stops the read and the caller gets null instead of content from an unlocked
 				// file.
-				if (!a.renameTo(file))
+				if (!itemFile.renameTo(file))
 				{
 					throw new IOException("Rename failed");
 				}
@@ -837,7 +837,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 				}
 				catch (IOException ex)
 				{
-					LOG.error(new java.lang.StringBuilder().append("Can not load or lock file ").append(a.getAbsolutePath()).toString(), ex);
+					LOG.error(new java.lang.StringBuilder().append("Can not load or lock file ").append(itemFile.getAbsolutePath()).toString(), ex);
 				}
 			}
 		}
@@ -887,10 +887,10 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 		[MethodImpl(MethodImplOptions.NoInlining)]
 		public virtual bool moveAbnormal(string moveToFolderName)
 		{
-			File file = new File(moveToFolderName);
+			File moveToFolder = new File(moveToFolderName);
 			// The call is refused only when the path neither exists nor is a folder; an existing
 			// plain file passes the check.
-			if (!file.exists() && !file.isDirectory())
+			if (!moveToFolder.exists() && !moveToFolder.isDirectory())
 			{
 				throw new RuntimeException(new java.lang.StringBuilder().append("Move to folder does not exist ").append(moveToFolderName).toString());
 			}
@@ -901,7 +901,7 @@ namespace be.business.connector.gfddpp.tipsystem.offline.queue
 				// The name is cut at the last "_LOCK", so the item keeps its unlocked name in the
 				// target folder. If the first file is not locked, lastIndexOf gives -1 and
 				// substring throws.
-				File to = new File(new java.lang.StringBuilder().append(file.getAbsolutePath()).append(File.separator).append(java.lang.String.instancehelper_substring(name, 0, java.lang.String.instancehelper_lastIndexOf(name, FILE_LOCK_SUFFIX))).toString());
+				File to = new File(new java.lang.StringBuilder().append(moveToFolder.getAbsolutePath()).append(File.separator).append(java.lang.String.instancehelper_substring(name, 0, java.lang.String.instancehelper_lastIndexOf(name, FILE_LOCK_SUFFIX))).toString());
 				FileUtils.moveFile(firstFile, to);
 				LOG.debug("copying file to not decryptable dir");
 				LOG.debug(" removing first file in message queue");

@@ -705,12 +705,12 @@ namespace be.business.connector.gfddpp.tipsystem.status.offline.queue
 			try
 			{
 				byteArrayOutputStream = new global::java.io.ByteArrayOutputStream();
-				int num;
+				int nextByte;
 				// Reads one byte at a time until end of stream (read returns -1). On an I/O error
 				// the partial data is discarded and null is returned.
-				while ((num = inputStream.read()) >= 0)
+				while ((nextByte = inputStream.read()) >= 0)
 				{
-					byteArrayOutputStream.write(num);
+					byteArrayOutputStream.write(nextByte);
 				}
 			}
 			catch (global::java.io.IOException ex)
